@@ -1,0 +1,59 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ContextMenuStripM As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents pumMove As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumMoveSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumPopUp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumFix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumNonFix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumFlex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumNonFlex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSuppress As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumNonSuppress As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumPushDown As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumPushSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumPushManual As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumKomaRepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumKomaCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumKomaScrap As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumTableT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumTName0 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumTableC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumCName0 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSepaM5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumSameKoma As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSameKomaNo As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSameKomaS As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumSameKomaK As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents pumKomaData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pumFuzai As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pumNonFuzai As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pumKantoku As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pumNonKantoku As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MenuHelp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHomePage As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelpSepa1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuVersion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpResist As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FontDialog1 As System.Windows.Forms.FontDialog
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Public WithEvents mnuCut As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuAppend As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPaste As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuDuplicate As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuDelete As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEditSepa3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuLineCut As System.Windows.Forms.ToolStripMenuItem
+
+End Class

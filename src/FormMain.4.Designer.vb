@@ -1,0 +1,53 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuLinePaste As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLineOrder As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLineInsert As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuLineDelete As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEditSepa4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuDirection As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEditSepa5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuMove As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuMoveSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPopUp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFix As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFlex As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSuppress As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFuzai As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKantoku As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEditSepa6 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuPushDown As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPushSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPushManual As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEditSepa7 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuKomaRepair As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKomaCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKomaScrap As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKeyRight As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKeyDown As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuKeyStop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpRemove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents mnuSetComPath As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuSetLabelLength As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbSaveDALVORIA As System.Windows.Forms.ToolStripButton
+    Public WithEvents tsSepaM1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbPrint As System.Windows.Forms.ToolStripDropDownButton
+    Public WithEvents tsSepaM2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbPrintTableT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbPrintTableC As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbPrintChangedList As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tssSepa1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbPrintData As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tssSepa2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsbPrintJisuuWeek As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbPrintJisuuT As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbPrintJisuuC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpVerUp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpStartVerUp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpSepa2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuPrintTableT1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPrintTableC1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbPrintTableT1 As System.Windows.Forms.ToolStripMenuItem
+End Class

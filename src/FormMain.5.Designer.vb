@@ -1,0 +1,54 @@
+Partial Class FormMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsbPrintTableC1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuJisuu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tssPrint3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuPrintJisuuReal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssSepa3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbPrintJisuuReal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuPrintTableTAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPrintTableCAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbPrintTableTAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbPrintTableCAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents pumEraseHasonKoma As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuTableMT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTableMC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuViewSepa3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuSelectPara As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModify1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModify2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModify3 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModify4 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModify5 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModify6 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModify7 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuParaModifyAuto As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsSepa5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbParaModify1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParaModify2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParaModify3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParaModify4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParaModify5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParaModify6 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParaModify7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbParaModifyAuto As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEditSepa8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuKomaData As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuKomaDataV As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSetWorkDay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSetPastTable As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolSepa2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSetPassword As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPrintTableFAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbPrintTableFAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPrintTableF1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbPrintTableF1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBaseDataN As System.Windows.Forms.ToolStripMenuItem
+End Class
