@@ -209,6 +209,37 @@ Partial Module DALVORIA
         End Try
     End Sub
 
+    Public Sub LoadPlan()
+        Dim K, M As String
+        Dim cK As Integer
+        ' The reader for SavePlan, line for line. Without the file (first run) the plan stays empty
+        ' and starts on 4/1 of this school year.
+        K = IO.Path.Combine(ComPath, "Plan.dat")
+        M = ""
+        Try
+            srOpen(K)
+            srReadLine(M)
+            srReadLine(StartDay)
+            srReadLine(M)
+            NFile = CInt(M)
+            For cK = 1 To NFile
+                srReadLine(WeekFileName(cK))
+            Next cK
+            srReadLine(M)
+            NDays = CInt(M)
+            For cK = 1 To NDays
+                srReadLine(PlanD(1, cK))
+            Next cK
+            srClose()
+        Catch ex As IO.FileNotFoundException
+            StartDay = DateSerial(Year(Now.AddMonths(-3)), 4, 1).ToString("yyyy/M/d")
+        Catch ex As Exception
+            srClose()
+            FileLoadError(K, ex)
+        End Try
+        ChangedPlanF = False
+    End Sub
+
     Public Sub SaveIniA()
         Dim IniName As String
         '																			Used
@@ -407,6 +438,289 @@ Partial Module DALVORIA
         End If
     End Sub
 
+    ''' <summary>
+    ''' 週ファイル（*.ttm、時間割作成ソフトの出力）I を読み、週テーブルと基本データに加える。
+    ''' </summary>
+    Public Sub MergeTTX(ByVal I As Integer, ByVal FirstF As Boolean)
+        ' Layout of a week file: one value per line, L = srReadLine, D = srReadData.
+        '   L version "10.03"
+        '   L day names (DayNameX), L period names (HourNameX), D LunchP
+        '   D days in the week (1-7), then D the number of periods of each day
+        '   The label blocks in SaveBaseData's order, names only:
+        '     D count, then L one name each: teachers, classes, special rooms, subjects,
+        '     選択科目名 (link names)
+        '     D count of 選択クラス, then L 14 columns each as the label window shows them
+        '     (the name, then class names, or class "-" class)
+        '     D count, then L one name each: 分類名
+        '   D count of lesson rows, then L 8 columns each as the data window shows them:
+        '     教師, 科目, クラス, 時数, 選択, 特別教室, 分類, 指定. Rows and blocks follow TransTTD
+        '     (a blank 時数 continues the block above, "+" in 指定 links to it). 指定 on a head
+        '     row is the lesson's place in the week, the day digit then the period digit ("23" is
+        '     day 2, period 3); a lesson with any other 指定 is loaded but not placed.
+        ' Names already loaded (BaseData.dat or an earlier week) are matched by text, and only new
+        ' ones are added. A lesson whose rows equal an existing one in all 8 columns is that lesson.
+        ' Day names, period names and LunchP are taken only when FirstF (no base data yet).
+        Dim M As String = ""
+        Dim N, ND, E, J, K, P, Q, W, D, H, C, T, F, NK As Integer
+        Dim KA(MA) As Integer
+        Dim RA(14) As String
+        Dim Week As String = Chr(64 + I) & "週"
+        Dim DoneF As Boolean
+        Try
+            srOpen(VBMy.FileName)
+            If FirstF Then
+                NT = 0 : NC = 0 : NF = 0 : NS = 0 : NB = 0 : NR = 0 : NH = 0 : NA = 0 : NCR = 0 : NFH = 0
+            End If
+            srReadLine(M)
+            srReadLine(M) : If FirstF Then DayNameX = M
+            srReadLine(M) : If FirstF Then HourNameX = M
+            srReadData(N) : If FirstF Then LunchP = N
+            srReadData(ND)
+            If NDayA < ND Then NDayA = ND
+            For D = 1 To ND
+                srReadData(DayHourA(I, D))
+                If NHourA < DayHourA(I, D) Then NHourA = DayHourA(I, D)
+            Next D
+
+            If Not MergeLabel(TName, NT, MT, Week, "教師名") Then Return
+            If Not MergeLabel(CName, NC, MC, Week, "クラス名") Then Return
+            ' As CheckName: each class stands for itself in GC, and shared sets go after 100.
+            For C = 1 To NC
+                GC(C) = C
+            Next C
+            If NCR = 0 Then NCR = 100
+            If Not MergeLabel(FName, NF, MF, Week, "特別教室名") Then Return
+            If Not MergeLabel(SName, NS, MS, Week, "科目名") Then Return
+            If Not MergeLabel(BName, NB, MB, Week, "選択科目名") Then Return
+            ' New 選択クラス go after NR, and SetCGroup turns them into RC1..RC2 as for the label window.
+            DNR = NR
+            srReadData(N)
+            For J = 1 To N
+                For K = 1 To 14
+                    srReadLine(RA(K))
+                Next K
+                If Array.IndexOf(RName, RA(1), 1, DNR) < 0 Then
+                    If DNR >= MR Then TTErrorOver(Week, "選択クラス名", RA(1)) : Return
+                    DNR = DNR + 1
+                    RName(DNR) = RA(1)
+                    ChangedBaseDataF = True
+                    For K = 1 To 14
+                        DataR(DNR, K) = RA(K)
+                    Next K
+                End If
+            Next J
+            SetCGroup()
+            NR = DNR
+            If Not MergeLabel(HName, NH, MH, Week, "分類名") Then Return
+
+            ' The rows are read after NA. Each lesson (a head row and the rows after it whose 時数
+            ' is blank or whose 指定 starts with "+") either matches an existing lesson or moves
+            ' down to NA + 1 and gets DAT..DLU.
+            srReadData(N)
+            If NA + N > MA Then TTErrorOver(Week, "コマデータ", CStr(N)) : Return
+            E = NA + N
+            For J = NA + 1 To E
+                For K = 1 To 8
+                    srReadLine(DataA(J, K))
+                Next K
+            Next J
+            P = NA + 1
+            NK = 0
+            Do While P <= E
+                Q = 1
+                Do While P + Q <= E AndAlso (DataA(P + Q, 4) = "" OrElse Left(DataA(P + Q, 8), 1) = "+")
+                    Q = Q + 1
+                Loop
+                K = FindKomaA(P, Q)
+                If K = 0 Then
+                    K = NA + 1
+                    For J = 0 To Q - 1
+                        For C = 1 To 8
+                            DataA(K + J, C) = DataA(P + J, C)
+                        Next C
+                    Next J
+                    NA = NA + Q
+                    SetKomaA(K, NA)
+                    ChangedBaseDataF = True
+                End If
+                NK = NK + 1
+                KA(NK) = K
+                P = P + Q
+            Loop
+            For J = NA + 1 To E
+                For C = 1 To 8
+                    DataA(J, C) = ""
+                Next C
+            Next J
+
+            ' PushDown places each lesson in the working tables with the weekday as the day, then
+            ' the cells move to the week tables and the working cells go back to empty.
+            For J = 1 To NK
+                K = KA(J)
+                W = DLU(K) \ 100
+                If W > 0 Then
+                    D = W \ 10 : H = W Mod 10
+                    If D < 1 Or D > ND Or H < 1 Or H + DLH(K) > DayHourA(I, D) Then
+                        Throw New IO.InvalidDataException("コマの位置が不適当です。（" & DataA(K, 1) & " " & DataA(K, 3) & " " & DataA(K, 8) & "）")
+                    End If
+                    PushDown(K, D, H, 0)
+                End If
+            Next J
+            For D = 1 To ND
+                For H = 1 To MHour
+                    For C = 1 To NC
+                        CTableA(I, C, D, H) = CTable(C, D, H) : CTable(C, D, H) = 0
+                    Next C
+                    For T = 1 To NT
+                        TTableA(I, T, D, H) = TTable(T, D, H) : TTable(T, D, H) = 0
+                    Next T
+                    For F = 1 To NF
+                        FTableA(I, F, D, H) = FTable(F, D, H) : FTable(F, D, H) = 10000
+                        ETableA(I, F, D, H) = ETable(F, D, H) : ETable(F, D, H) = 0
+                    Next F
+                Next H
+            Next D
+            DoneF = True
+        Catch ex As Exception
+            FileLoadError(VBMy.FileName, ex)
+        Finally
+            srClose()
+            ' SetGC also sets OkF, so the result is set only here.
+            OkF = DoneF
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' MergeTTX's label block: reads a count and that many names, and adds each name not yet in
+    ''' Names(1..N). False, after TTErrorOver, when N would pass Max.
+    ''' </summary>
+    Private Function MergeLabel(ByVal Names() As String, ByRef N As Integer, ByVal Max As Integer, ByVal Week As String, ByVal LabelName As String) As Boolean
+        Dim K, J As Integer
+        Dim A As String = ""
+        srReadData(K)
+        For J = 1 To K
+            srReadLine(A)
+            If Array.IndexOf(Names, A, 1, N) < 0 Then
+                If N >= Max Then
+                    TTErrorOver(Week, LabelName, A)
+                    Return False
+                End If
+                N = N + 1
+                Names(N) = A
+                ChangedBaseDataF = True
+            End If
+        Next J
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Returns the existing lesson (1..NA) whose Q rows equal rows P..P+Q-1 in all 8 columns, or 0.
+    ''' </summary>
+    Private Function FindKomaA(ByVal P As Integer, ByVal Q As Integer) As Integer
+        Dim K, J, C As Integer
+        Dim SameF As Boolean
+        K = 1
+        Do While K <= NA
+            If DLQ(K) + 1 = Q Then
+                SameF = True
+                For J = 0 To Q - 1
+                    For C = 1 To 8
+                        If DataA(K + J, C) <> DataA(P + J, C) Then SameF = False
+                    Next C
+                Next J
+                If SameF Then Return K
+            End If
+            K = K + DLQ(K) + 1
+        Loop
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Sets DAT..DLU of rows IA..IB from their 8 text columns by TransTTD's rules, except that a
+    ''' place in 指定 only goes into DLU (place * 100 + 1) and nothing is queued in UpKoma. LoadFile's
+    ''' SetDKS sets DDS..DKC2 afterwards. An unknown name throws, as the file is then malformed.
+    ''' </summary>
+    Private Sub SetKomaA(ByVal IA As Integer, ByVal IB As Integer)
+        Dim WI, WS, WQ, WR, WHFC, WTop, WXA, WE, WCA, WCB, WH, J As Integer
+        Dim WStr As String
+        Dim WtateF As Boolean
+        WI = IA
+        Do While WI <= IB
+            WQ = 0
+            Do While WI + WQ < IB AndAlso DataA(WI + WQ + 1, 4) = ""
+                WQ = WQ + 1
+            Loop
+            WHFC = IVal(DataA(WI, 4))
+            WStr = DataA(WI, 8)
+            DBX(WI) = 0
+            If Left(WStr, 1) <> "+" Then
+                WTop = WI
+                DLN(WI) = 0 : DLQ(WI) = WQ
+                WtateF = (WStr <> "")
+                If WtateF Then
+                    WXA = WHFC
+                    DLH(WI) = WHFC - 1 : DLU(WI) = 1 : DBH(WI) = WHFC - 1
+                    If Left(WStr, 1) = "*" Then DBX(WI) = IVal(Mid(WStr, 2)) Else DLU(WI) = IVal(WStr) * 100 + 1
+                Else
+                    WXA = 1
+                    DLH(WI) = 0 : DLU(WI) = WHFC : DBH(WI) = 0
+                End If
+            Else
+                DLN(WTop) = DLN(WTop) + 1 : DLQ(WTop) = DLQ(WTop) + WQ + 1
+                DLN(WI) = -DLN(WTop) : DLQ(WI) = WTop - WI : DLH(WI) = -WXA : DLU(WI) = 0
+                If WtateF Then
+                    WXA = WXA + WHFC : DLH(WTop) = DLH(WTop) + WHFC : DBH(WI) = WHFC - 1 : DBX(WI) = IVal(Mid(WStr, 2))
+                Else
+                    WXA = WXA + 1 : DLH(WTop) = DLH(WTop) + 1 : DBH(WI) = 0
+                End If
+            End If
+            Array.Clear(CF, 0, CF.Length)
+            For WS = 0 To WQ
+                WR = WI + WS
+                ' As SearchGC: "*", a class, or a 選択クラス (1000 + its number); a blank class
+                ' after the first row keeps the one above.
+                If WS = 0 Or DataA(WR, 3) > "" Then
+                    If DataA(WR, 3) = "*" Then
+                        WE = 0 : WCA = 0 : WCB = -1
+                    Else
+                        WE = SearchC(DataA(WR, 3)) : WCA = WE : WCB = WE
+                        If WE = 0 Then J = SearchR(DataA(WR, 3)) : WE = J + 1000 : WCA = RC1(J) : WCB = RC2(J)
+                    End If
+                End If
+                DAT(WR) = SearchT(DataA(WR, 1))
+                DAS(WR) = SearchS(DataA(WR, 2))
+                DAC(WR) = WE : DAC1(WR) = WCA : DAC2(WR) = WCB
+                DAF(WR) = SearchF(DataA(WR, 6))
+                If DAT(WR) = 0 Or DAS(WR) = 0 Or WE = 1000 Or (DAF(WR) = 0 And DataA(WR, 6) > "") Then
+                    Throw New IO.InvalidDataException("コマデータに未登録の名前があります。（" & DataA(WR, 1) & " " & DataA(WR, 2) & " " & DataA(WR, 3) & " " & DataA(WR, 6) & "）")
+                End If
+                ' The 分類 number counts the room's room/分類 pairs, adding a new pair as TransTTD does.
+                DAE(WR) = 0
+                If DataA(WR, 7) > "" Then
+                    WH = SearchH(DataA(WR, 7))
+                    For J = 1 To NFH
+                        If HFNo(J) = DAF(WR) Then
+                            DAE(WR) = DAE(WR) + 1
+                            If HHNo(J) = WH Then Exit For
+                        End If
+                    Next J
+                    If J > NFH Then NFH = NFH + 1 : HFNo(NFH) = DAF(WR) : HHNo(NFH) = WH : DAE(WR) = DAE(WR) + 1
+                End If
+                For J = WCA To WCB
+                    CF(GC(J)) = True
+                Next J
+                If WS = 0 Then
+                    DBQ(WR) = WQ : DBS(WR) = SearchB(DataA(WR, 5))
+                Else
+                    DBQ(WR) = -WS : DBS(WR) = 0 : DBH(WR) = 0 : DBX(WR) = 0 : DBC1(WR) = 0 : DBC2(WR) = 0
+                    DLN(WR) = 0 : DLQ(WR) = 0 : DLH(WR) = 0 : DLU(WR) = 0
+                End If
+            Next WS
+            SetGC(DBC1(WI), DBC2(WI))
+            WI = WI + WQ + 1
+        Loop
+    End Sub
+
     Private Sub InitializeFTable()
         Dim I, J, K, F2 As Integer
         For I = 1 To 4
@@ -466,6 +780,8 @@ Partial Module DALVORIA
         Dim J As Integer
         NDay = NDayLast
         For J = ILastNikka + 1 To NDays
+            ' LoadNikka may already have filled every slot.
+            If NDay >= EditDays Then Exit For
             ' Row NDay + 1 is filled before knowing whether the day has any periods. Days with
             ' zero slots are skipped and their row is reused for the next plan.
             GetPlan(J, NDay + 1) '振り分け処理

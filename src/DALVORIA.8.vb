@@ -456,6 +456,129 @@ Continue1:
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Reads the system file Nikka.dat as SaveNikka writes it. Saved days from today (IPlanNow) on
+    ''' fill slots 1..NDayLast, at most EditDays, and SetNow goes on after plan day ILastNikka.
+    ''' Saved days before today that JisuuLastDay does not yet cover are added to the actual hours
+    ''' (and to PastFile when PastF); past days without saved data are added from the plan.
+    ''' </summary>
+    Sub LoadNikka()
+        Dim F1 As String = Path.Combine(ComPath, "Nikka.dat")
+        Dim Vn, SY, Vs, K As String
+        Dim ND, VY, VM, VH, VZ, D1, D, H, C, T, f, I, J, JS, JJ, N As Integer
+        Dim VL As Long
+        Dim CT(MC, MHour) As Integer
+
+        Vn = "" : SY = "" : Vs = ""
+        NDayLast = 0
+        ILastNikka = IPlanNow - 1
+        ' JJ is the first plan day not yet in the actual hours: the day after JisuuLastDay.
+        JJ = IPlanNow
+        If IsDate(StartDay) And IsDate(JisuuLastDay) Then JJ = DateDiff(DateInterval.Day, Date.Parse(StartDay), Date.Parse(JisuuLastDay)) + 2
+        If JJ < 1 Then JJ = 1
+        JS = JJ
+        Try
+            srOpen(F1)
+            srReadData(Vn)
+            srReadData(SY)
+            '開始年月日のチェック
+            If SY <> StartDay Then
+                srClose()
+                MsgOkE("授業計画の開始年月日が保存時と異なるため、授業変更データを読み込みできません。")
+                Exit Sub
+            End If
+            ' As MergeNikka, the counts stored in the file keep the reading aligned.
+            srReadData(ND)
+            srReadData(VY)
+            srReadData(VM)
+            srReadData(VH)
+            For D1 = 1 To ND
+                srReadData(Vs)  '日付
+                srReadData(VZ)  '時数
+                J = DateDiff(DateInterval.Day, Date.Parse(StartDay), Date.Parse(Vs)) + 1
+                If J >= IPlanNow And NDayLast < EditDays Then
+                    NDayLast = NDayLast + 1
+                    D = NDayLast
+                    K = Left(PlanD(0, J), 5) : DeleteSpace(K) : DT(D) = K
+                    DW(D) = PlanW(J) : DP(D) = J
+                    DayHour(D) = VZ
+                    If NHour < VZ Then NHour = VZ
+                    ILastNikka = J
+                    For H = 1 To VZ
+                        For C = 1 To VY
+                            srReadData(CTable(C, D, H))
+                        Next
+                        For T = 1 To VM
+                            srReadData(TTable(T, D, H))
+                            srReadData(TKTable(T, D, H))
+                        Next
+                        For f = 1 To VH
+                            srReadData(FTable(f, D, H))
+                            srReadData(ETable(f, D, H))
+                        Next
+                    Next
+                Else
+                    ' Only the class cells of a past day are kept, for its actual hours.
+                    For H = 1 To VZ
+                        For C = 1 To VY
+                            srReadData(CT(C, H))
+                        Next
+                        For T = 1 To VM
+                            srReadData(I)
+                            srReadData(I)
+                        Next
+                        For f = 1 To VH
+                            srReadData(I)
+                            srReadData(VL)
+                        Next
+                    Next
+                    If J < IPlanNow And J >= JJ Then
+                        AddJisuuBasic(JJ, J - 1)
+                        For H = 1 To VZ
+                            For C = 1 To VY
+                                AddJisuuCS(CT(C, H), C)
+                            Next
+                        Next
+                        If PastF Then
+                            Try
+                                swOpen(PastFile, True)
+                                WriteTable(J, VZ, CT)
+                                swClose()
+                            Catch ex As Exception
+                                swClose()
+                                FileSaveError(PastFile, ex)
+                            End Try
+                        End If
+                        JJ = J + 1
+                    End If
+                End If
+            Next
+            srReadData(NUpKoma)
+            For I = 1 To NUpKoma
+                srReadData(UpKoma(I))
+            Next
+            ' Rows after NA are lesson data still being typed, kept as text only.
+            srReadData(N)
+            For I = NA + 1 To NA + N
+                For J = 1 To 8
+                    srReadLine(DataA(I, J))
+                Next
+            Next
+            DNA = NA + N
+            srClose()
+        Catch ex As FileNotFoundException
+        Catch ex As Exception
+            srClose()
+            FileLoadError(F1, ex)
+        End Try
+        ' The days up to yesterday are now counted.
+        If JS < IPlanNow Then
+            AddJisuuBasic(JJ, IPlanNow - 1)
+            JisuuLastDay = Date.Parse(StartDay).AddDays(IPlanNow - 2).ToString("yyyy/MM/dd")
+            ChangedJisuuF = True
+        End If
+    End Sub
+
     Sub MergeNikka(F1 As String)
         Dim I1, I2, D1, D, H, C, T, f, I, J, VZ As Integer
         Dim FoundF As Boolean

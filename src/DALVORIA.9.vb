@@ -316,6 +316,127 @@ Partial Module DALVORIA
             FileSaveError(FileName, ex)
         End Try
     End Sub
+    Public Sub LoadBaseData()
+        Dim FileName As String = Path.Combine(ComPath, "BaseData.dat")
+        Dim Vl As String = ""
+        ' The reader for SaveBaseData, value for value. ExistBaseDataF tells LoadFile whether the
+        ' week files merge onto this data or build it.
+        ExistBaseDataF = False
+        Try
+            srOpen(FileName)
+            srReadLine(Vl)
+            ' The start day the data was saved under is read and not used.
+            srReadLine(Vl)
+            srReadLine(DayNameX)
+            srReadLine(HourNameX)
+            srReadData(LunchP)
+            srReadData(NT)
+            For T = 1 To NT
+                srReadLine(TName(T))
+                srReadData(TNo(T))
+                ' TP is the inverse of TNo.
+                TP(TNo(T)) = T
+                srReadData(TSepa(T))
+                For I = 0 To 2
+                    srReadData(TPara(T, I))
+                Next I
+            Next T
+            srReadData(NC)
+            For C = 1 To NC
+                srReadLine(CName(C))
+                srReadData(CourseP(C))
+                srReadData(CourseN(C))
+                srReadData(CNo(C))
+                CP(CNo(C)) = C
+                srReadData(CSepa(C))
+            Next C
+            srReadData(NF)
+            For F = 1 To NF
+                srReadLine(FName(F))
+                srReadData(FKyoyou(F))
+                srReadData(FNo(F))
+                FP(FNo(F)) = F
+                srReadData(FSepa(F))
+                srReadData(BunruiP(F))
+            Next F
+            srReadData(NS)
+            For S = 1 To NS
+                srReadLine(SName(S))
+                srReadLine(DataS(S, 2))
+                srReadLine(DataS(S, 3))
+                srReadData(SPara(S, 0))
+                srReadData(SPara(S, 1))
+            Next S
+            srReadData(NB)
+            For C = 1 To NB
+                srReadLine(BName(C))
+                srReadData(BPara(C, 0))
+                srReadData(BPara(C, 1))
+            Next C
+            srReadData(NR)
+            For R = 1 To NR
+                srReadLine(RName(R))
+                srReadData(RC1(R))
+                srReadData(RC2(R))
+                For J = 2 To MFormOrder
+                    srReadLine(DataR(R, J))
+                Next J
+            Next R
+            srReadData(NCR)
+            For I = 1 To NCR
+                srReadData(GC(I))
+            Next I
+            srReadData(NH)
+            For H = 1 To NH
+                srReadLine(HName(H))
+            Next H
+            srReadData(NFH)
+            For F = 1 To NFH
+                srReadData(HFNo(F))
+                srReadData(HHNo(F))
+            Next F
+            srReadData(NA)
+            For I = 1 To NA
+                For J = 1 To 8
+                    srReadLine(DataA(I, J))
+                Next J
+                srReadData(DAT(I))
+                srReadData(DAS(I))
+                srReadData(DAC(I))
+                srReadData(DAC1(I))
+                srReadData(DAC2(I))
+                srReadData(DAF(I))
+                srReadData(DAE(I))
+                srReadData(DDS(I))
+                srReadData(DSC1(I))
+                srReadData(DSC2(I))
+                srReadData(DDK(I))
+                srReadData(DKC1(I))
+                srReadData(DKC2(I))
+                srReadData(DBQ(I))
+                srReadData(DBS(I))
+                srReadData(DBH(I))
+                srReadData(DBX(I))
+                srReadData(DBC1(I))
+                srReadData(DBC2(I))
+                srReadData(DLN(I))
+                srReadData(DLQ(I))
+                srReadData(DLH(I))
+                srReadData(DLU(I))
+            Next I
+            srReadData(NL)
+            For I = 1 To NL
+                srReadLine(LName(I, 0))
+                srReadLine(LName(I, 1))
+            Next I
+            srClose()
+            ExistBaseDataF = True
+        Catch ex As FileNotFoundException
+        Catch ex As Exception
+            srClose()
+            FileLoadError(FileName, ex)
+        End Try
+    End Sub
     Public Sub ToPlus()
         Try
             Dim NewComPath As String = ComPath

@@ -214,6 +214,7 @@ Friend Class FormModifyC
   End Sub
   '-------------------------------------------------------------------------------
   Private Sub VScroll1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
+    If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
     '-------------------------------------------------------------------------------
     PosC = VScroll1.Value
     '------
@@ -222,6 +223,7 @@ Friend Class FormModifyC
   End Sub
   '-------------------------------------------------------------------------------
   Private Sub HScroll1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HScroll1.ValueChanged
+    If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
     '-------------------------------------------------------------------------------
     DayTop = HScroll1.Value
     DayBottom = DayTop + DispDays - 1
@@ -246,6 +248,7 @@ Friend Class FormModifyC
   End Sub
   '-------------------------------------------------------------------------------
   Private Sub HScroll2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HScroll2.ValueChanged
+    If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
     '-------------------------------------------------------------------------------
     DisplayUpTable()
     '-------------------------------------------------------------------------------

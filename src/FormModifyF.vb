@@ -146,6 +146,7 @@ Friend Class FormModifyF
     ''' value and does not fire again.
     ''' </summary>
     Private Sub VScroll1_ValueChanged(sender As Object, e As EventArgs) Handles VScroll1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         Call GetText()
         TextF = False
         Text2.Visible = False
@@ -158,6 +159,7 @@ Friend Class FormModifyF
     ''' and copies the position to the other editing forms that are open.
     ''' </summary>
     Private Sub HScroll1_ValueChanged(sender As Object, e As EventArgs) Handles HScroll1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         Call GetText()
         TextF = False
         Text2.Visible = False

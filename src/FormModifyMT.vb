@@ -255,6 +255,7 @@ Friend Class FormModifyMT
     '　機　能 : スクロールバーの値が変化した時の処理
     '*********************************************************************************
     Private Sub VScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         Call DisplayTable()
     End Sub
     '*********************************************************************************
@@ -266,6 +267,7 @@ Friend Class FormModifyMT
     '　機　能 : スクロールバーの値が変化した時の処理
     '*********************************************************************************
     Private Sub HScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HScroll1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         Call DisplayTable()
     End Sub
     '*********************************************************************************
@@ -277,6 +279,7 @@ Friend Class FormModifyMT
     '　機　能 : スクロールバーの値が変化した時の処理
     '*********************************************************************************
     Private Sub VScroll2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScroll2.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         Call DisplayUpTable()
     End Sub
     '*********************************************************************************

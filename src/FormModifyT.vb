@@ -175,11 +175,13 @@ Friend Class FormModifyT
     End Sub
 
     Private Sub VScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScroll1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         PosT = VScroll1.Value
         Combo1.SelectedIndex = PosT - 1
     End Sub
 
     Private Sub HScroll1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HScroll1.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         DayTop = HScroll1.Value         '日の先頭
         DayBottom = DayTop + DispDays - 1
         If DayBottom > NDay Then DayBottom = NDay
@@ -208,6 +210,7 @@ Friend Class FormModifyT
 
 
     Private Sub HScroll2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HScroll2.ValueChanged
+        If Not IsHandleCreated Then Exit Sub ' Mono raises ValueChanged when InitializeComponent sets Minimum
         DisplayUpTable()
 
     End Sub

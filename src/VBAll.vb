@@ -534,14 +534,15 @@ Module VBAll
         LoadIniF = False
     End Sub
 
-    '最新版の番号を設定（VerUp/URL）のアドレスから読み、FileVer と比べる
+    '最新版の番号を設定（VerUp/URL）のアドレスの最後の行から読み、FileVer と比べる
     Sub VerUp(ByVal StartF As Boolean)
         Dim NewVer As String
         Try
             Dim Req As Net.WebRequest = Net.WebRequest.Create(GetSetting(ProjectSubFolder, "VerUp", "URL", "http://localhost:8765/version.txt"))
             Req.Timeout = 5000
             Using R As New IO.StreamReader(Req.GetResponse.GetResponseStream)
-                NewVer = R.ReadLine.Trim
+                NewVer = R.ReadToEnd.Trim
+                NewVer = NewVer.Substring(NewVer.LastIndexOf(vbLf) + 1).Trim
             End Using
         Catch ex As Exception
             If Not StartF Then MsgOkE("更新サーバーに接続できないため、最新版を確認できません。")
