@@ -54,6 +54,17 @@ Public Class ProgramFixture
         Host.Invoke(Sub() Application.ExitThread())
     End Sub
 
+    ''' <summary>Rebuilds the timetables from the week files as 時間割の初期化 (すべて) does, and clears the dialogs and the step history.</summary>
+    Shared Sub Reset()
+        UI(Sub()
+               CallPrivate(Main, "ReLoadAll")
+               ResetDo()
+               ChangedNikkaF = False
+               UsableA = False : UsableB = False
+               ClearDialogs()
+           End Sub)
+    End Sub
+
     ''' <summary>Runs A on the UI thread and waits for it.</summary>
     Shared Sub UI(A As Action)
         Dim Err As Exception = Nothing
