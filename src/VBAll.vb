@@ -474,10 +474,6 @@ Module VBAll
         UserName = GetSetting(ProjectSubFolder, "FormProduct", "UN", "")
         ProductNo = GetSetting(ProjectSubFolder, "FormProduct", "PN", "")
         CheckRightUser()
-        If Not RightUserF Then
-            UserName = "体験ユーザー"
-            ProductNo = ""
-        End If
         SchoolAllUserF = SchoolF And RightUserF
         ServerF = SchoolAllUserF
         UsableA = RightUserF
@@ -485,9 +481,12 @@ Module VBAll
         LimitDate = ""
     End Sub
 
+    '認められない利用者は体験ユーザーとする
     Sub CheckRightUser()
         RightUserF = False
         SchoolF = False
+        UserName = "体験ユーザー"
+        ProductNo = ""
     End Sub
 
     Sub SaveServerID()

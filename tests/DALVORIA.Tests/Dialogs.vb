@@ -43,7 +43,9 @@ Public Module Dialogs
                     F.DialogResult = DialogResult.OK
                 End If
             ElseIf Handlers.Count > 0 Then
-                Handlers.Dequeue()(F)
+                ' Posted, not run here: the timer does not tick again while its handler runs.
+                Dim H As Action(Of Form) = Handlers.Dequeue()
+                F.BeginInvoke(Sub() H(F))
             Else
                 Messages.Add("(" & F.Name & ")")
                 F.Close()
