@@ -598,6 +598,7 @@ Continue1:
             srReadData(SY)
             '開始年月日のチェック
             If SY <> StartDay Then
+                srClose()
                 MsgOkE("授業計画の開始年月日が保存時と異なるため、授業変更データを読み込みできません。")
                 Exit Sub
             End If

@@ -31,6 +31,14 @@ Public Module Dialogs
         For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not F.Visible OrElse Not F.Modal OrElse Seen.Contains(F) Then Continue For
             Seen.Add(F)
+            ' The program shows the same form object again, so it is forgotten once hidden.
+            Dim Forget As EventHandler = Nothing
+            Forget = Sub(S, A)
+                         If F.Visible Then Exit Sub
+                         Seen.Remove(F)
+                         RemoveHandler F.VisibleChanged, Forget
+                     End Sub
+            AddHandler F.VisibleChanged, Forget
             Dim T As FieldInfo = F.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If T IsNot Nothing Then
                 Messages.Add(CStr(T.GetValue(F)))
