@@ -34,7 +34,7 @@ Friend Class FormKomaData
                 .Columns(i - 1).HeaderCell.Value = tmp
                 .Columns(i - 1).SortMode = DataGridViewColumnSortMode.NotSortable
                 ' Str puts a space before positive numbers and Mid drops it: i = 3 gives
-                ' "ColWidth3". FormClosed writes the same keys.
+                ' "ColWidth3". FormClosing writes the same keys.
                 .Columns(i - 1).Width = GetKeyInt(Name, "ColWidth" & Mid(Str(i), 2), GetCellWidth(tmp, LenM(i) + 4))
             Next i
         End With
@@ -64,7 +64,8 @@ Friend Class FormKomaData
         End If
     End Sub
 
-    Private Sub FormKomaData_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    ' Mono disposes an MDI child's grid before FormClosed, so the widths are kept on FormClosing.
+    Private Sub FormKomaData_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim i As Integer
 
         SaveForm(Me, Nothing)

@@ -71,7 +71,8 @@ Partial Friend Class FormUpKoma
         End If
     End Sub
 
-    Private Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    ' Mono disposes an MDI child's grid before FormClosed, so the widths are kept on FormClosing.
+    Private Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         SaveForm(Me)
 
