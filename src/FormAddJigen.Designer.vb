@@ -45,7 +45,6 @@ Partial Class FormAddJigen
         '
         'List1
         '
-        Me.List1.ItemHeight = 12
         Me.List1.Location = New System.Drawing.Point(14, 30)
         Me.List1.Name = "List1"
         Me.List1.Size = New System.Drawing.Size(120, 220)

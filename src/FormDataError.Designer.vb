@@ -28,7 +28,6 @@ Partial Class FormDataError
         'List1
         '
         Me.List1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.List1.ItemHeight = 12
         Me.List1.Location = New System.Drawing.Point(0, 0)
         Me.List1.Name = "List1"
         Me.List1.Size = New System.Drawing.Size(543, 258)

@@ -36,7 +36,6 @@ Imports VB = Microsoft.VisualBasic
     'List1
     '
     Me.List1.Dock = System.Windows.Forms.DockStyle.Fill
-    Me.List1.ItemHeight = 12
     Me.List1.Location = New System.Drawing.Point(0, 0)
     Me.List1.Name = "List1"
     Me.List1.Size = New System.Drawing.Size(135, 277)
