@@ -15,7 +15,8 @@ Friend Class FormBaseDataN
     ''' </summary>
     Dim JN As Integer = 3
 	
-    Dim FormName As String = Me.Name
+    ' Me.Name is still empty while field initialisers run, so the name is written out.
+    Dim FormName As String = "FormBaseDataN"
     '基本データ数
 	Private Sub FormBaseDataN_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         '基本データ数、使用数、使用率（%）

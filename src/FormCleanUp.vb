@@ -120,6 +120,9 @@ Public Class FormCleanUp
 
                     RestartF = True
                     Application.Restart()
+                    ' Under Mono the quit that Restart posts ends only this dialog's loop, and the
+                    ' program would stay running with no window, so it ends here.
+                    End
 
                 Else
                     MsgOkI("削除するデータはありませんでした。")

@@ -192,10 +192,12 @@ Partial Friend Class FormMain
         Dim res As Integer
         Dim MessStr As String
 
-        ' A restart skips every save and prompt and only removes the current-user entry.
+        ' A restart skips every data save and prompt, and removes the current-user entry.
         If RestartF Then
             RestartF = False
             DeleteCurrentUser()
+            ' Mono's Application.Exit raises no FormClosed, where SaveIni runs, so it runs here too.
+            SaveIni()
         ElseIf SettingF Then
             eventArgs.Cancel = True
         ElseIf Not WriteOkF Then

@@ -121,6 +121,9 @@ Friend Class FormStartNendo
         ' when they close.
         RestartF = True
         Application.Restart()
+        ' Under Mono the quit that Restart posts ends only this dialog's loop, and the program would
+        ' stay running with no window, so it ends here.
+        End
 
         Me.Close()
 
