@@ -9,15 +9,9 @@ Public Class ToolTests
 
     ''' <summary>
     ''' Queues A for the next modal form T, run after the dialog poll returns so that the message boxes
-    ''' and forms it opens are answered too; a failure closes the form and is thrown by Check. The
-    ''' program's instance of T is dropped first: a form shown again with no poll in between would
-    ''' not be answered.
+    ''' and forms it opens are answered too; a failure closes the form and is thrown by Check.
     ''' </summary>
     Private Shared Sub Handle(Of T As Form)(A As Action(Of T))
-        Dim P As Type = GetType(VBAll).Assembly.GetType("DALVORIA.My.MyProject")
-        Dim F As Object = P.GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        Dim Prop = F.GetType.GetProperty(GetType(T).Name)
-        If Prop IsNot Nothing Then Prop.SetValue(F, Nothing)
         Handlers.Enqueue(Sub(f0) f0.BeginInvoke(Sub()
                                                      Try
                                                          A(CType(f0, T))
