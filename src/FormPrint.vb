@@ -261,8 +261,9 @@ Friend Class FormPrint
         For Each sz In PrintDocument1.PrinterSettings.PaperSizes
             cmbPaperSize.Items.Add(sz)
             ' The stored paper is matched by its PaperKind name. When several sizes share a kind,
-            ' the last one wins. With no match, the first size is used.
-            If sz.Kind.ToString = PaperKind Then
+            ' the last one wins. With no match, the first size is used. Mono gives most CUPS sizes
+            ' the kind Custom, so the first word of the name ("B4 (JIS)" gives "B4") stands in.
+            If sz.Kind.ToString = PaperKind Or Split(sz.PaperName)(0) = PaperKind Then
                 cmbPaperSize.SelectedIndex = cmbPaperSize.Items.Count - 1
             End If
         Next
@@ -404,6 +405,9 @@ Friend Class FormPrint
 			PrintDocument1.DefaultPageSettings = PageSetting
 
 			FormPreview.PrintPreviewControl1.Document = PrintDocument1
+			' The preview window is used again, and setting the same document keeps the pages of
+			' the last preview, so they are made again.
+			FormPreview.PrintPreviewControl1.InvalidatePreview()
 			FormPreview.ShowDialog()
 
 			' Printing after the preview goes ahead only if OkF is still True once the preview
@@ -709,6 +713,7 @@ Friend Class FormPrint
         PrinterName = cmbPrinterName.Text
         PaperSize = CType(cmbPaperSize.SelectedItem, System.Drawing.Printing.PaperSize)
         PaperKind = PaperSize.Kind.ToString
+        If PaperSize.Kind = Printing.PaperKind.Custom Then PaperKind = Split(PaperSize.PaperName)(0)
 
         If optLand.Checked = True Then
             Landscape = True

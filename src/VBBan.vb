@@ -73,6 +73,8 @@ Module VBBan
             Dim YLen As Integer = .PaperSize.Height
             ZWid = .PrintableArea.Width
             YWid = .PrintableArea.Height
+            ' Mono leaves PrintableArea empty, so the whole paper stands in for it.
+            If ZWid = 0 Then ZWid = ZLen : YWid = YLen
             ' Both pairs are swapped so that Z stays the width across the page and Y the height
             ' down it.
             If .Landscape = True Then
@@ -148,6 +150,13 @@ Module VBBan
             If KeisenF = True Then
                 MarginHead = MarginHead - PrintCharH
             End If
+        End If
+
+        ' Mono's printer graphics draw text as if one unit were a point, whatever PageUnit says, so
+        ' for a real print there every unit is made a point and scaled to a hundredth of an inch.
+        If PreviewF = False And Type.GetType("Mono.Runtime") IsNot Nothing Then
+            PrinterObject.Graphics.PageUnit = GraphicsUnit.Point
+            PrinterObject.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
         End If
 
     End Sub
