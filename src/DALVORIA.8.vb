@@ -504,19 +504,7 @@ Continue1:
                     DayHour(D) = VZ
                     If NHour < VZ Then NHour = VZ
                     ILastNikka = J
-                    For H = 1 To VZ
-                        For C = 1 To VY
-                            srReadData(CTable(C, D, H))
-                        Next
-                        For T = 1 To VM
-                            srReadData(TTable(T, D, H))
-                            srReadData(TKTable(T, D, H))
-                        Next
-                        For f = 1 To VH
-                            srReadData(FTable(f, D, H))
-                            srReadData(ETable(f, D, H))
-                        Next
-                    Next
+                    ReadNikkaDay(D, VZ, VY, VM, VH)
                 Else
                     ' Only the class cells of a past day are kept, for its actual hours.
                     For H = 1 To VZ
@@ -579,6 +567,25 @@ Continue1:
         End If
     End Sub
 
+    ''' <summary>
+    ''' Nikka.dat の 1 日分（VZ 時限、講座数 VY、教師数 VM、特別教室数 VH）の表を D 日目に読む。
+    ''' </summary>
+    Private Sub ReadNikkaDay(D As Integer, VZ As Integer, VY As Integer, VM As Integer, VH As Integer)
+        For H As Integer = 1 To VZ
+            For C As Integer = 1 To VY
+                srReadData(CTable(C, D, H))
+            Next
+            For T As Integer = 1 To VM
+                srReadData(TTable(T, D, H))
+                srReadData(TKTable(T, D, H))
+            Next
+            For f As Integer = 1 To VH
+                srReadData(FTable(f, D, H))
+                srReadData(ETable(f, D, H))
+            Next
+        Next
+    End Sub
+
     Sub MergeNikka(F1 As String)
         Dim I1, I2, D1, D, H, C, T, f, I, J, VZ As Integer
         Dim FoundF As Boolean
@@ -629,20 +636,7 @@ Continue1:
                     DayHour(D) = VZ
                     ' NHour grows when the file holds longer days.
                     If NHour < VZ Then NHour = VZ
-                    For H = 1 To VZ
-                        '講座数　＝　VY
-                        For C = 1 To VY
-                            srReadData(CTable(C, D, H))
-                        Next
-                        For T = 1 To VM
-                            srReadData(TTable(T, D, H))
-                            srReadData(TKTable(T, D, H))
-                        Next
-                        For f = 1 To VH
-                            srReadData(FTable(f, D, H))
-                            srReadData(ETable(f, D, H))
-                        Next
-                    Next
+                    ReadNikkaDay(D, VZ, VY, VM, VH)
                 Else
                     ' Unmatched days are still read in full so the stream stays aligned for the
                     ' next day.
