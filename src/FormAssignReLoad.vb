@@ -26,10 +26,10 @@ Public Class FormAssignReLoad
             cmbDayS.Items.Add(DT(i) & "(" & DayName(DW(i)) & ")")
             cmbDayE.Items.Add(DT(i) & "(" & DayName(DW(i)) & ")")
         Next
-        ' DayS and DayE are 1-based day numbers that must already lie within 1..NDay, because item
-        ' i-1 holds day i.
-        cmbDayS.SelectedIndex = DayS - 1
-        cmbDayE.SelectedIndex = DayE - 1
+        ' DayS and DayE are 1-based day numbers within 1..NDay, because item i-1 holds day i; with
+        ' no day left (NDay 0) nothing is selected.
+        cmbDayS.SelectedIndex = Math.Min(DayS, NDay) - 1
+        cmbDayE.SelectedIndex = Math.Min(DayE, NDay) - 1
 
         btnOK.Select()
     End Sub

@@ -187,6 +187,26 @@ Public Class FileEditTests
                           End Sub)
     End Sub
 
+    <Fact>
+    Sub ReLoadOpensAgainWhenNoLessonDayIsLeft()
+        ProgramFixture.Reset()
+        ProgramFixture.UI(Sub()
+                              Dim Plan(NDays) As String
+                              For K As Integer = 1 To NDays : Plan(K) = PlanD(1, K) : PlanD(1, K) = "" : Next
+                              Try
+                                  Handlers.Enqueue(Sub(f) CType(f, FormAssignReLoad).btnOK.PerformClick())
+                                  Main.mnuReLoad.PerformClick()
+                                  Assert.Equal(0, NDay)
+                                  Handlers.Enqueue(Sub(f) CType(f, FormAssignReLoad).btnCancel.PerformClick())
+                                  Main.mnuReLoad.PerformClick()
+                                  Assert.False(OkF)
+                              Finally
+                                  For K As Integer = 1 To NDays : PlanD(1, K) = Plan(K) : Next
+                              End Try
+                          End Sub)
+        ProgramFixture.Reset()
+    End Sub
+
     ' ---- J5 ------------------------------------------------------------------------------
 
     <Fact>
