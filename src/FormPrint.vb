@@ -409,6 +409,9 @@ Friend Class FormPrint
 			' the last preview, so they are made again.
 			FormPreview.PrintPreviewControl1.InvalidatePreview()
 			FormPreview.ShowDialog()
+			' Mono's preview control leaves its preview controller on the document, so every later print
+			' would go to the preview: the printer's controller is put back.
+			PrintDocument1.PrintController = New Printing.StandardPrintController
 
 			' Printing after the preview goes ahead only if OkF is still True once the preview
 			' dialog closes.

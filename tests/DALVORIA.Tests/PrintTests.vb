@@ -228,4 +228,25 @@ Public Class PrintTests
                               End Try
                           End Sub)
     End Sub
+
+    <Fact>
+    Sub PrintFromThePreviewGoesToThePrinter()
+        ' A real print job, so only where a printer is installed: without one FormPrint closes itself.
+        If Printing.PrinterSettings.InstalledPrinters.Count = 0 Then Return
+        ProgramFixture.Reset()
+        Dim Jobs As New List(Of Boolean) ' for each print job: does its controller make a preview?
+        ProgramFixture.UI(Sub()
+                              UsableA = True
+                              Dim P As FormPrint = ProgramFixture.Forms(Of FormPrint)()
+                              AddHandler P.PrintDocument1.BeginPrint, Sub(S, E) Jobs.Add(P.PrintDocument1.PrintController.IsPreview)
+                              ' 印刷プレビュー; the preview is drawn, then its 印刷 button is clicked.
+                              Handlers.Enqueue(Sub(F) CType(F, FormPrint).btnPreview.PerformClick())
+                              Handlers.Enqueue(Sub(F)
+                                                   CType(F, FormPreview).PrintPreviewControl1.Refresh()
+                                                   CType(F, FormPreview).tsbPrint.PerformClick()
+                                               End Sub)
+                              Open(ProgramFixture.Main.mnuPrintTableTAll)
+                          End Sub)
+        Assert.Equal({True, False}, Jobs)
+    End Sub
 End Class
