@@ -501,6 +501,7 @@ Continue1:
                     D = NDayLast
                     K = Left(PlanD(0, J), 5) : DeleteSpace(K) : DT(D) = K
                     DW(D) = PlanW(J) : DP(D) = J
+                    GetPlan(J, D)
                     DayHour(D) = VZ
                     If NHour < VZ Then NHour = VZ
                     ILastNikka = J

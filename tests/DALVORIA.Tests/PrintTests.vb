@@ -82,6 +82,46 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Sub ChangedTeacherListAfterSaveAndStartListsOnlyTheChanges()
+        ProgramFixture.Reset()
+        Try
+            ProgramFixture.UI(Sub()
+                                  UsableA = True : UsableB = True
+                                  Dim M As FormMain = ProgramFixture.Main, FT As FormModifyT = ModifyTests.FT
+                                  ' 山田 moves two lessons of day 1 (hours 5 and 6 to 1 and 2) and is absent on day 3.
+                                  ModifyTests.ShowT()
+                                  For H As Integer = 1 To 2
+                                      ModifyTests.Confirm()
+                                      ModifyTests.Press(FT, 1, H + 4)
+                                      ModifyTests.Edit(M.mnuMove)
+                                      ModifyTests.Press(FT, 1, H)
+                                  Next
+                                  ModifyTests.Press(FT, 3, LessonHour(TNo(1), 3))
+                                  ModifyTests.Edit(M.mnuFuzai)
+                                  Open(M.mnuPrintTableT)
+                                  Assert.Equal({2, 1, 3}, {ChangedDayN, ChangedDay(1), ChangedDay(2)})
+                                  PN = 2 : PP(1) = 1 : PP(2) = 3
+                                  Dim Before As String = Clip()
+                                  Handlers.Enqueue(Sub(f)
+                                                       CType(f, FormAssignFile).optNormal.Checked = True
+                                                       CType(f, FormAssignFile).btnOK.PerformClick()
+                                                   End Sub)
+                                  M.mnuSave.PerformClick()
+                                  ' The start, as FormMain_Load runs it after LoadFile, on day rows as empty as in a new process.
+                                  Array.Clear(FileA, 0, FileA.Length) : Array.Clear(WeekA, 0, WeekA.Length) : Array.Clear(HourA, 0, HourA.Length)
+                                  ResetPlanError() : LoadNikka() : SetNow() : SetTable() : SetRank() : SetSBL() : SetKS() : SetTTot() : SetTKan()
+                                  Open(M.mnuPrintTableT)
+                                  Assert.Equal({2, 1, 3}, {ChangedDayN, ChangedDay(1), ChangedDay(2)})
+                                  PN = 2 : PP(1) = 1 : PP(2) = 3
+                                  Assert.Equal(Before, Clip())
+                              End Sub)
+        Finally
+            ProgramFixture.UI(Sub() IO.File.Delete(IO.Path.Combine(ComPath, "Nikka.dat")))
+            ProgramFixture.Reset()
+        End Try
+    End Sub
+
+    <Fact>
     Sub ChangeNoticeOfTodayComparesWithTodayBase()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
