@@ -2,6 +2,10 @@ Partial Friend Class FormMain
     Inherits System.Windows.Forms.Form
 
     Private Sub FormMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        ' Under Mono a form given its MDI parent becomes the active child while still hidden, and the
+        ' view in use gets Deactivate (a LoadF check makes such a form). Put in front first, the new
+        ' form takes nothing from that view, as on Windows.
+        AddHandler Controls.OfType(Of MdiClient)().First().ControlAdded, Sub(sender As Object, e As ControlEventArgs) e.Control.BringToFront()
         ' Slots follow fixed numbers and some, such as 3, are not filled; code indexing MenuDo or
         ' mnuModify must skip empty slots.
         MenuDo(1) = mnuUndo
@@ -185,6 +189,17 @@ Partial Friend Class FormMain
             ' timetable settings and lesson plan from the Nikka menu.
             MsgOkI("本年度の授業はすべて終了しています。" & vbCrLf & "［日課］メニューの［時間割の設定］および［授業計画］を更新してください。")
         End If
+    End Sub
+    ''' <summary>
+    ''' Mono raises an MDI child's Activated only when its window is made: when a view is activated
+    ''' again (each press in a view calls Activate) its focus has already made it FormMain's
+    ''' ActiveControl, so no Activated follows. The number is taken from the active child here.
+    ''' Mono also hands a menu shortcut to the focused view's own ProcessCmdKey before this form's,
+    ''' so the Edit menu is brought up to date here too, as ProcessCmdKey would.
+    ''' </summary>
+    Private Sub FormMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
+        ActiveFormModifyNo = Array.IndexOf({"FormModifyT", "FormModifyC", "FormModifyF", "FormModifyMT", "FormModifyMC", "FormUpKoma", "FormKomaData"}, ActiveMdiChild?.Name) + 1
+        MenuEdit_DropDownOpening(New Object(), New System.EventArgs())
     End Sub
     Private Sub FormMain_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 

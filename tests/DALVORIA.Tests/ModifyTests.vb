@@ -443,6 +443,30 @@ Public Class ModifyTests
     End Sub
 
     <Fact>
+    Sub RightClickCommandsFollowOneAnotherInTheViewOpenedFromTheViewMenu()
+        ProgramFixture.Reset()
+        Confirm()
+        ProgramFixture.UI(Sub()
+                              Dim M = ProgramFixture.Main
+                              ' Both start closed: the view opens from the menu, and the move makes
+                              ' the room timetable without showing it, as the first move does.
+                              ProgramFixture.Forms(Of FormModifyF)().Close()
+                              FT.Close()
+                              ProgramFixture.CallPrivate(M, "MenuView_DropDownOpening", Nothing, EventArgs.Empty)
+                              M.mnuTableT.PerformClick()
+                              FT.Combo1.SelectedIndex = 0
+                              Dim K = Cell(1, 5), L = Cell(1, 4)
+                              Press(FT, 1, 5, MouseButtons.Right, False)
+                              M.pumMove.PerformClick()
+                              Press(FT, 1, 1)
+                              Assert.Equal(K, Cell(1, 1))
+                              Press(FT, 1, 4, MouseButtons.Right, False)
+                              M.pumFix.PerformClick()
+                              Assert.Equal(L + 20000, Cell(1, 4))
+                          End Sub)
+    End Sub
+
+    <Fact>
     Sub CtrlClickRepeatsTheLastModifyCommand()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
