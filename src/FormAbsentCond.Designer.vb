@@ -34,7 +34,7 @@ Partial Class FormAbsentCond
 	<System.Diagnostics.DebuggerStepThrough()> _
 	Private Sub InitializeComponent()
 		Me.Label0 = New System.Windows.Forms.Label
-		Me.DataGridView1 = New System.Windows.Forms.DataGridView
+		Me.DataGridView1 = New DataGridViewKey
 		Me.btnOK = New System.Windows.Forms.Button
 		Me.btnCancel = New System.Windows.Forms.Button
 		Me.Label1 = New System.Windows.Forms.Label

@@ -78,7 +78,7 @@ Friend Class FormAbsentCond
 		If e.KeyCode = Keys.Enter Then
 			' GetCellDisplayRectangle gives an empty rectangle for a cell that is off screen, so
 			' the editor opens only over a visible cell.
-			If DataGridView1.CurrentCell.Displayed Then
+			If CurrentCellDisplayed(DataGridView1) Then
 				SetText()
 			End If
 			' This stops Enter from moving the grid to the next row.

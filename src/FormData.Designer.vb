@@ -39,7 +39,7 @@
 		Me.pumLineDelete = New System.Windows.Forms.ToolStripMenuItem()
 		Me.pumEditSepa2 = New System.Windows.Forms.ToolStripSeparator()
 		Me.pumMakeKoma = New System.Windows.Forms.ToolStripMenuItem()
-		Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+		Me.DataGridView1 = New DataGridViewKey
 		Me.Text1 = New System.Windows.Forms.TextBox()
 		Me.ContextMenuStrip1.SuspendLayout()
 		CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()

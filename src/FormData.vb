@@ -343,7 +343,7 @@ Friend Class FormData
 		If KeyCode = System.Windows.Forms.Keys.Return Then
 			' GetCellDisplayRectangle gives an empty rectangle for a cell that is not on screen,
 			' so no editor is opened there.
-			If DataGridView1.CurrentCell.Displayed Then
+			If CurrentCellDisplayed(DataGridView1) Then
 				SetText()
 			End If
 			e.SuppressKeyPress = True
@@ -355,7 +355,7 @@ Friend Class FormData
 		' Printable characters start an edit, and the typed character replaces the cell text.
 		' Control characters are ignored.
 		If KeyAscii > 31 Then
-			If DataGridView1.CurrentCell.Displayed Then
+			If CurrentCellDisplayed(DataGridView1) Then
 				SetText(KeyAscii)
 			End If
 		End If

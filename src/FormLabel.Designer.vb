@@ -40,7 +40,7 @@ Partial Class FormLabel
     'コード エディタを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.DataGridView1 = New System.Windows.Forms.DataGridView
+        Me.DataGridView1 = New DataGridViewKey
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.pumGPopUp = New System.Windows.Forms.ToolStripMenuItem
         Me.pumGFix = New System.Windows.Forms.ToolStripMenuItem

@@ -253,7 +253,7 @@ Public Class FormLabelAppend
         If e.KeyCode = System.Windows.Forms.Keys.Enter Then
             ' An editor is placed only over a cell that is on screen, since its bounds come from
             ' the displayed rectangle.
-            If DataGridView1.CurrentCell.Displayed Then
+            If CurrentCellDisplayed(DataGridView1) Then
                 SetText()
             End If
             e.SuppressKeyPress = True
@@ -291,7 +291,7 @@ Public Class FormLabelAppend
             ' Only printable characters start editing. Control characters such as Backspace, Enter
             ' and Escape do not.
             Case Is > 31
-                If DataGridView1.CurrentCell.Displayed Then
+                If CurrentCellDisplayed(DataGridView1) Then
                     SetText(KeyA)
                 End If
         End Select

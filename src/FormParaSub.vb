@@ -268,7 +268,7 @@ Friend Class FormParaSub
             Case e.KeyCode = Keys.Enter
                 ' The editor is placed on the cell's display rectangle, so it opens only for a
                 ' visible cell; suppressing the key keeps the grid from moving down.
-                If DataGridView1.CurrentCell.Displayed Then SetText()
+                If CurrentCellDisplayed(DataGridView1) Then SetText()
                 e.SuppressKeyPress = True
 
             ' Clipboard shortcuts act only when no editor is open, so inside the editor those keys
@@ -299,7 +299,7 @@ Friend Class FormParaSub
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         ' Codes up to &H1F are control keys; a printable character opens the editor with that
         ' character as its text.
-        If KeyAsc > &H1F AndAlso DataGridView1.CurrentCell.Displayed Then SetText(KeyAsc)
+        If KeyAsc > &H1F AndAlso CurrentCellDisplayed(DataGridView1) Then SetText(KeyAsc)
     End Sub
     'スクロール
     Private Sub DataGridView1_Scroll(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles DataGridView1.Scroll

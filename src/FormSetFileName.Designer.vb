@@ -34,7 +34,7 @@ Partial Class FormSetFileName
 		Me.btnOK = New System.Windows.Forms.Button
 		Me.btnSet = New System.Windows.Forms.Button
 		Me.txtStart = New System.Windows.Forms.TextBox
-		Me.DataGridView1 = New System.Windows.Forms.DataGridView
+		Me.DataGridView1 = New DataGridViewKey
 		Me.Label0 = New System.Windows.Forms.Label
 		Me.Text1 = New System.Windows.Forms.TextBox
 		Me.btnInsert = New System.Windows.Forms.Button

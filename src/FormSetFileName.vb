@@ -94,7 +94,7 @@ Friend Class FormSetFileName
 	End Sub
 	Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
 		If e.KeyCode = Keys.Enter Then
-			If DataGridView1.CurrentCell.Displayed = True Then
+			If CurrentCellDisplayed(DataGridView1) Then
 				Call SetText()
 			End If
 			' Enter is swallowed so the grid does not move to the next row.

@@ -27,7 +27,7 @@ Partial Class FormTPara
 		Me.components = New System.ComponentModel.Container()
 		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FormTPara))
 		Me.Text1 = New System.Windows.Forms.TextBox()
-		Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+		Me.DataGridView1 = New DataGridViewKey
 		Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
 		Me.pumCut = New System.Windows.Forms.ToolStripMenuItem()
 		Me.pumCopy = New System.Windows.Forms.ToolStripMenuItem()

@@ -177,7 +177,7 @@ Friend Class FormTPara
         If KeyCode = Keys.Enter Then
             ' GetCellDisplayRectangle is empty for a cell that is not displayed, so the editor
             ' only opens on a visible cell.
-            If DataGridView1.CurrentCell.Displayed Then
+            If CurrentCellDisplayed(DataGridView1) Then
                 Call SetText()
             End If
             e.SuppressKeyPress = True
@@ -211,7 +211,7 @@ Friend Class FormTPara
         ' Control characters such as Backspace and Escape do not open the editor; a printable key
         ' opens it seeded with that character.
         If KeyCode > 31 Then
-            If DataGridView1.CurrentCell.Displayed Then
+            If CurrentCellDisplayed(DataGridView1) Then
                 Call SetText(KeyCode)
             End If
         End If

@@ -394,11 +394,22 @@ Module VBAll
             .AllowUserToDeleteRows = False
             .AllowUserToResizeRows = False
             .EditMode = DataGridViewEditMode.EditProgrammatically
+            ' Under Mono a keystroke still opens the grid's own editor unless the grid is read-only;
+            ' the forms edit through their own text boxes.
+            .ReadOnly = True
             .SelectionMode = DataGridViewSelectionMode.CellSelect
             .RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.EnableResizing
             .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
         End With
     End Sub
+
+    ''' <summary>
+    ''' DataGridViewCell.Displayed of the grid's current cell. Mono never sets Displayed, so it is
+    ''' read from the part of the cell on screen.
+    ''' </summary>
+    Function CurrentCellDisplayed(ByVal dgv As DataGridView) As Boolean
+        Return dgv.GetCellDisplayRectangle(dgv.CurrentCell.ColumnIndex, dgv.CurrentCell.RowIndex, True).Width > 0
+    End Function
 
     Function GetCellWidth(ByVal Title As String, ByVal L As Integer) As Integer
         Return Math.Max(NLen(Title) + 2, L) * CharWidth + 2
@@ -559,3 +570,21 @@ Module VBAll
     End Sub
 
 End Module
+
+''' <summary>
+''' The grid of the forms that handle its keys (Enter opens their own editor) or clear its selection
+''' on Leave, as it behaves on Windows: under Mono a key the KeyDown handler has handled still goes
+''' on to the grid's own processing (Enter moves the current cell down), and Leave comes while the
+''' grid keeps the focus.
+''' </summary>
+Public Class DataGridViewKey
+    Inherits DataGridView
+    Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+        Return e.Handled OrElse MyBase.ProcessDataGridViewKey(e)
+    End Function
+    Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+        ' Mono raises Leave when an MDI child that is already active is activated again, while the
+        ' grid keeps the focus; the forms' Leave handlers would clear the selection.
+        If Not Focused Then MyBase.OnLeave(e)
+    End Sub
+End Class

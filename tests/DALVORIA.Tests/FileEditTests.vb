@@ -428,22 +428,34 @@ Public Class FileEditTests
     <Fact>
     Sub TheEnterKeyMovesTheEditorRightDownOrNowhere()
         ProgramFixture.Reset()
+        Dim G As DataGridView = Nothing, IB As Integer, Fixed As String = ""
         ProgramFixture.UI(Sub()
-                              Dim G As DataGridView = OpenKomaData()
-                              Dim IB As Integer = FormDataA(1).IB
-                              Dim Moves As New Dictionary(Of ToolStripMenuItem, Integer()) From {
-                                  {Main.mnuKeyRight, {IB, 2}}, {Main.mnuKeyDown, {IB + 1, 1}}, {Main.mnuKeyStop, {IB, 1}}}
-                              For Each M In Moves
+                              G = OpenKomaData()
+                              IB = FormDataA(1).IB
+                              Fixed = CStr(G.Rows(IB - 2).Cells(3).Value)
+                          End Sub)
+        ' A fixed row (a lesson of the week files) takes no typing.
+        ProgramFixture.KeysInto(G, IB - 2, 3, 1, "7", "Return")
+        ProgramFixture.UI(Sub() Assert.Equal(Fixed, CStr(G.Rows(IB - 2).Cells(3).Value)))
+        Dim Moves As New Dictionary(Of ToolStripMenuItem, Integer()) From {
+            {Main.mnuKeyRight, {IB, 2}}, {Main.mnuKeyDown, {IB + 1, 1}}, {Main.mnuKeyStop, {IB, 1}}}
+        For Each M In Moves
+            ProgramFixture.UI(Sub()
                                   M.Key.PerformClick()
                                   Assert.True(M.Key.Checked)
                                   Assert.Equal(1, Main.mnuDirection.DropDownItems.Cast(Of ToolStripMenuItem).Count(Function(x) x.Checked))
-                                  G.CurrentCell = G.Rows(IB - 1).Cells(0)
-                                  ProgramFixture.CallPrivate(FormDataA(1), "SetText", 0)
-                                  ProgramFixture.CallPrivate(FormDataA(1), "TextKeyReturn")
+                              End Sub)
+            ' A typed key opens the window's own editor, and Enter closes it and moves on.
+            ProgramFixture.KeysInto(G, IB - 1, 0, 1, "x", "BackSpace", "Return")
+            ProgramFixture.UI(Sub()
                                   Assert.Equal(M.Value, {G.CurrentCell.RowIndex + 1, G.CurrentCell.ColumnIndex + 1})
                                   FormDataA(1).GetText()
-                              Next
-                              FormDataA(1).Close()
-                          End Sub)
+                              End Sub)
+        Next
+        ' Enter on the grid opens the editor on the cell, and the cell stays where it is.
+        ProgramFixture.KeysInto(G, IB - 1, 0, 1, "Return")
+        ProgramFixture.UI(Sub() Assert.Equal({IB, 1}, {G.CurrentCell.RowIndex + 1, G.CurrentCell.ColumnIndex + 1}))
+        ProgramFixture.Xdo("key", "Return")
+        ProgramFixture.UI(Sub() FormDataA(1).Close())
     End Sub
 End Class

@@ -256,19 +256,24 @@ Public Class ModifyTests
                    G.cmbHourS.SelectedIndex = 0 : G.cmbHourE.SelectedIndex = 5
                    G.btnOK.PerformClick()
                End Sub)
+        Dim K As Integer, L As FormLabel = Nothing
         ProgramFixture.UI(Sub()
                               ShowT()
-                              Dim K = Cell(1, 5)
+                              K = Cell(1, 5)
                               ProgramFixture.CallPrivate(ProgramFixture.Main, "MenuView_DropDownOpening", Nothing, EventArgs.Empty)
                               ProgramFixture.Main.mnuLabelT.PerformClick()
-                              Dim L = FormLabelA(1)
-                              L.DataGridView1.CurrentCell = L.DataGridView1.Rows(0).Cells(0)
-                              L.DataGridView1.Rows(0).Selected = True
-                              ' As the right-click that opens the list's menu does.
-                              ProgramFixture.CallPrivate(L, "GetSelectedRows")
-                              ProgramFixture.CallPrivate(L, "pumGroup_Click", L.pumGFix, EventArgs.Empty)
-                              Assert.Equal(K + 20000, Cell(1, 5))
+                              L = FormLabelA(1)
                           End Sub)
+        ' The first teacher is chosen with a click, and a right-click opens the list's menu.
+        ProgramFixture.KeysInto(L.DataGridView1, 0, 0, 1)
+        ProgramFixture.KeysInto(L.DataGridView1, 0, 0, 3)
+        Dim P As Point
+        ProgramFixture.UI(Sub()
+                              Assert.True(L.pumDisplayTable.Enabled)
+                              P = L.ContextMenuStrip1.PointToScreen(New Point(L.pumGFix.Bounds.X + 20, L.pumGFix.Bounds.Y + L.pumGFix.Bounds.Height \ 2))
+                          End Sub)
+        ProgramFixture.Xdo("mousemove", CStr(P.X), CStr(P.Y), "click", "1")
+        ProgramFixture.UI(Sub() Assert.Equal(K + 20000, Cell(1, 5)))
     End Sub
 
     <Fact>

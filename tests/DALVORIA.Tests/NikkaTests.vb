@@ -106,14 +106,18 @@ Public Class NikkaTests
     End Sub
 
 
-    ''' <summary>Types a lesson row (教師, 科目, クラス, 時数) into the first free row of コマデータの追加, as its editor leaves it.</summary>
+    ''' <summary>
+    ''' Types a lesson row (教師, 科目, クラス, 時数) into the first free row of コマデータの追加: a key opens
+    ''' the window's editor on each cell, the value comes into it as an input method hands it over,
+    ''' and Enter keeps it.
+    ''' </summary>
     Private Shared Sub TypeLesson(ParamArray V() As String)
-        With FormDataA(1)
-            For J As Integer = 0 To V.Length - 1
-                .DataGridView1.Rows(NA).Cells(J).Value = V(J)
-            Next
-            .ChangeF = True
-        End With
+        ProgramFixture.UI(Sub() Main.mnuKeyStop.PerformClick())
+        For J As Integer = 0 To V.Length - 1
+            ProgramFixture.KeysInto(FormDataA(1).DataGridView1, NA, J, 1, "x")
+            ProgramFixture.UI(Sub() FormDataA(1).ActiveControl.Text = V(J))
+            ProgramFixture.Xdo("key", "Return")
+        Next
     End Sub
 
     ''' <summary>Drops lessons a test made: the base data are read again from the week files.</summary>
@@ -138,15 +142,19 @@ Public Class NikkaTests
                                   Assert.True(FormDataA(1).Visible)
                                   Assert.Equal("コマデータの追加", FormDataA(1).Text)
                                   Assert.Equal(NA + 1, FormDataA(1).IB)
-                                  TypeLesson("加藤", "美術", "1-1", "1")
+                              End Sub)
+            TypeLesson("加藤", "美術", "1-1", "1")
+            ProgramFixture.UI(Sub()
                                   Click(Main.mnuMakeKoma)
                                   Assert.Equal(N0 + 1, NA)
                                   Assert.Equal(U0 + 1, NUpKoma)
                                   Assert.Equal(NA, UpKoma(NUpKoma))
                                   Assert.Equal("加藤", TName(DAT(NA)))
                                   Assert.Equal(FixedCellForeColor, FormDataA(1).DataGridView1.Rows(NA - 1).Cells(0).Style.ForeColor)
-                                  ' The same row typed again duplicates lesson NA.
-                                  TypeLesson("加藤", "美術", "1-1", "1")
+                              End Sub)
+            ' The same row typed again duplicates lesson NA.
+            TypeLesson("加藤", "美術", "1-1", "1")
+            ProgramFixture.UI(Sub()
                                   Click(Main.mnuMakeKoma)
                                   Assert.Equal("コマNO." & (NA + 1) & "は、NO." & NA & "にすでに存在します。" & vbCrLf & "NO." & (NA + 1) & "のコマデータは削除し、NO." & NA & "にカーソルを移動し、右クリックしてください。", LastMessage)
                                   Assert.Equal(N0 + 1, NA)
@@ -166,7 +174,9 @@ Public Class NikkaTests
             ProgramFixture.UI(Sub()
                                   N0 = NA
                                   Click(Main.mnuAppendData)
-                                  TypeLesson("誰か", "美術", "1-1", "1")
+                              End Sub)
+            TypeLesson("誰か", "美術", "1-1", "1")
+            ProgramFixture.UI(Sub()
                                   Click(Main.mnuMakeKoma)
                                   Assert.Equal("データに1個の誤りがありました。", LastMessage)
                                   Assert.Equal(N0, NA)

@@ -92,6 +92,33 @@ Public Class ProgramFixture
         Return M.Invoke(If(TypeOf Target Is Type, Nothing, Target), Args)
     End Function
 
+    ''' <summary>Runs xdotool on the X display (the user's mouse and keyboard), then lets the program take the events.</summary>
+    Shared Sub Xdo(ParamArray Args() As String)
+        Process.Start("xdotool", String.Join(" ", Args)).WaitForExit()
+        Thread.Sleep(300)
+        UI(Sub() Application.DoEvents())
+    End Sub
+
+    ''' <summary>Clicks cell (R, C) of grid G (0-based) with mouse button B (1 left, 3 right), then types Keys (a character, or an xdotool key name).</summary>
+    Shared Sub KeysInto(G As DataGridView, R As Integer, C As Integer, B As Integer, ParamArray Keys() As String)
+        Dim P As Point, Top As String = ""
+        UI(Sub()
+               G.FindForm.Activate()
+               G.CurrentCell = G.Rows(R).Cells(C)
+               Top = If(G.FindForm.IsMdiChild, G.FindForm.MdiParent, G.FindForm).Handle.ToString
+           End Sub)
+        UI(Sub()
+               Application.DoEvents()
+               Dim Rc As Rectangle = G.GetCellDisplayRectangle(C, R, True)
+               P = G.PointToScreen(New Point(Rc.X + Rc.Width \ 2, Rc.Y + Rc.Height \ 2))
+           End Sub)
+        Xdo("mousemove", CStr(P.X), CStr(P.Y), "click", CStr(B))
+        ' The keys go to the window, as a window manager gives it the keyboard on a click.
+        For Each K As String In Keys
+            Xdo(If(K.Length = 1, "type", "key"), "--window", Top, K)
+        Next
+    End Sub
+
     ''' <summary>Clicks a menu item of the main window as a user does.</summary>
     Shared Sub Menu(Item As ToolStripItem)
         Item.PerformClick()
@@ -102,3 +129,4 @@ End Class
 Public Class ProgramCollection
     Implements ICollectionFixture(Of ProgramFixture)
 End Class
+

@@ -295,13 +295,14 @@ Public Class ToolTests
         End Try
     End Sub
 
-    ''' <summary>Types Name into the first new row of ラベル名の追加 and presses OK.</summary>
+    ''' <summary>Types Name (and More in the next cells) into the first new row of ラベル名の追加, as TypeLesson does, and presses OK.</summary>
     Private Shared Sub AppendName(Kind As Integer, Name As String, ParamArray More() As String)
         Handle(Of FormLabelAppend)(Sub(A)
-                                       ProgramFixture.CallPrivate(A, "SetText", 0)
-                                       A.Text1.Text = Name
-                                       For J As Integer = 1 To More.Length
-                                           A.DataGridView1.CurrentRow.Cells(J).Value = More(J - 1)
+                                       Dim R As Integer = A.DataGridView1.CurrentCell.RowIndex
+                                       For J As Integer = 0 To More.Length
+                                           ProgramFixture.KeysInto(A.DataGridView1, R, J, 1, "x")
+                                           A.ActiveControl.Text = If(J = 0, Name, More(J - 1))
+                                           ProgramFixture.Xdo("key", "Return")
                                        Next
                                        A.btnOK.PerformClick()
                                        If A.Visible Then A.btnCancel.PerformClick()
