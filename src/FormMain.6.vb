@@ -85,8 +85,10 @@ Partial Friend Class FormMain
 #End Region
 #Region "FormMainのコントロール"
     Private Sub ToolStripStatusLabel2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripStatusLabel2.Click
-        ' This sends Esc to the active window.
-        SendKeys.Send("{ESC}")
+        ' Esc goes to the focused control of the active window, as the key itself does. (Under Mono
+        ' SendKeys reaches no window.)
+        Dim C As Control = ActiveMdiChild?.ActiveControl
+        If C IsNot Nothing Then C.PreProcessControlMessage(Message.Create(C.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
     End Sub
 #End Region
     Private Function GetTitle(ByRef A As String) As String

@@ -448,6 +448,31 @@ Public Class ModifyTests
     End Sub
 
     <Fact>
+    Sub StatusBarCancelEndsAPendingMoveAndSuggestionAsEscDoes()
+        ProgramFixture.Reset()
+        ProgramFixture.UI(Sub()
+                              Dim M = ProgramFixture.Main
+                              ShowT()
+                              Dim K = Cell(1, 5)
+                              Press(FT, 1, 5)
+                              Edit(M.mnuMove)
+                              Assert.NotEqual(0, SettingNo)
+                              M.ToolStripStatusLabel2.PerformClick()
+                              Assert.Equal(0, SettingNo)
+                              Press(FT, 1, 1)
+                              Assert.Equal(K, Cell(1, 5))
+                              ' 代入候補 waits for a start cell.
+                              Press(FT, 1, 5)
+                              Edit(M.mnuPopUp)
+                              PressUp(1)
+                              Edit(M.mnuPushSearch, 2)
+                              Assert.NotEqual(0, SettingNo)
+                              M.ToolStripStatusLabel2.PerformClick()
+                              Assert.Equal(0, SettingNo)
+                          End Sub)
+    End Sub
+
+    <Fact>
     Sub RightClickCommandsFollowOneAnotherInTheViewOpenedFromTheViewMenu()
         ProgramFixture.Reset()
         Confirm()
