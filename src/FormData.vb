@@ -208,10 +208,13 @@ Friend Class FormData
 		End If
 	End Sub
 	
-	Private Sub FormData_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+	Friend Sub FormData_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 		Dim UnloadMode As System.Windows.Forms.CloseReason = eventArgs.CloseReason
 		Dim SectionFormData As String
 		Dim j As Integer
+		' Mono raises FormClosing at exit also for a data window never shown, and again for one its
+		' main window has disposed; neither holds anything to keep.
+		If Not LoadF OrElse IsDisposed Then Exit Sub
 		SectionFormData = "FormData" & Mid$(Str(FormNo), 2)
 		GetText()
 		' A close by the user only hides the form so it can be shown again. Other close reasons

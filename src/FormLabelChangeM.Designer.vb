@@ -48,7 +48,7 @@ Partial Class FormLabelChangeM
         '
         Me.btnT.Location = New System.Drawing.Point(21, 12)
         Me.btnT.Name = "btnT"
-        Me.btnT.Size = New System.Drawing.Size(100, 25)
+        Me.btnT.Size = New System.Drawing.Size(100, 30)
         Me.btnT.TabIndex = 0
         Me.btnT.Tag = "1"
         Me.btnT.Text = "教師名"
@@ -56,9 +56,9 @@ Partial Class FormLabelChangeM
         '
         'btnC
         '
-        Me.btnC.Location = New System.Drawing.Point(21, 42)
+        Me.btnC.Location = New System.Drawing.Point(21, 47)
         Me.btnC.Name = "btnC"
-        Me.btnC.Size = New System.Drawing.Size(100, 25)
+        Me.btnC.Size = New System.Drawing.Size(100, 30)
         Me.btnC.TabIndex = 1
         Me.btnC.Tag = "2"
         Me.btnC.Text = "クラス名"
@@ -66,9 +66,9 @@ Partial Class FormLabelChangeM
         '
         'btnF
         '
-        Me.btnF.Location = New System.Drawing.Point(21, 72)
+        Me.btnF.Location = New System.Drawing.Point(21, 82)
         Me.btnF.Name = "btnF"
-        Me.btnF.Size = New System.Drawing.Size(100, 25)
+        Me.btnF.Size = New System.Drawing.Size(100, 30)
         Me.btnF.TabIndex = 2
         Me.btnF.Tag = "3"
         Me.btnF.Text = "特別教室名"
@@ -76,9 +76,9 @@ Partial Class FormLabelChangeM
         '
         'btnS
         '
-        Me.btnS.Location = New System.Drawing.Point(21, 102)
+        Me.btnS.Location = New System.Drawing.Point(21, 117)
         Me.btnS.Name = "btnS"
-        Me.btnS.Size = New System.Drawing.Size(100, 25)
+        Me.btnS.Size = New System.Drawing.Size(100, 30)
         Me.btnS.TabIndex = 3
         Me.btnS.Tag = "4"
         Me.btnS.Text = "科目名"
@@ -86,9 +86,9 @@ Partial Class FormLabelChangeM
         '
         'btnB
         '
-        Me.btnB.Location = New System.Drawing.Point(23, 132)
+        Me.btnB.Location = New System.Drawing.Point(23, 152)
         Me.btnB.Name = "btnB"
-        Me.btnB.Size = New System.Drawing.Size(100, 25)
+        Me.btnB.Size = New System.Drawing.Size(100, 30)
         Me.btnB.TabIndex = 4
         Me.btnB.Tag = "5"
         Me.btnB.Text = "選択科目名"
@@ -96,9 +96,9 @@ Partial Class FormLabelChangeM
         '
         'btnR
         '
-        Me.btnR.Location = New System.Drawing.Point(21, 162)
+        Me.btnR.Location = New System.Drawing.Point(21, 187)
         Me.btnR.Name = "btnR"
-        Me.btnR.Size = New System.Drawing.Size(100, 25)
+        Me.btnR.Size = New System.Drawing.Size(100, 30)
         Me.btnR.TabIndex = 5
         Me.btnR.Tag = "6"
         Me.btnR.Text = "選択クラス名"
@@ -106,9 +106,9 @@ Partial Class FormLabelChangeM
         '
         'Label1
         '
-        Me.Label1.Location = New System.Drawing.Point(20, 209)
+        Me.Label1.Location = New System.Drawing.Point(20, 229)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(250, 80)
+        Me.Label1.Size = New System.Drawing.Size(250, 100)
         Me.Label1.TabIndex = 6
         Me.Label1.Text = "《重要》" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "［OK］をクリックすると、『日課番』は終了しますので、その後『時間番』におい" & _
             "て時間割ファイルのラベル名も変更してください。"
@@ -116,7 +116,7 @@ Partial Class FormLabelChangeM
         'btnCancel
         '
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btnCancel.Location = New System.Drawing.Point(142, 300)
+        Me.btnCancel.Location = New System.Drawing.Point(142, 340)
         Me.btnCancel.Margin = New System.Windows.Forms.Padding(4)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(97, 41)
@@ -126,7 +126,7 @@ Partial Class FormLabelChangeM
         '
         'btnOK
         '
-        Me.btnOK.Location = New System.Drawing.Point(21, 300)
+        Me.btnOK.Location = New System.Drawing.Point(21, 340)
         Me.btnOK.Margin = New System.Windows.Forms.Padding(4)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(97, 41)
@@ -138,7 +138,7 @@ Partial Class FormLabelChangeM
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 15.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(282, 354)
+        Me.ClientSize = New System.Drawing.Size(282, 394)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.Label1)

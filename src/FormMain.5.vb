@@ -693,7 +693,13 @@ Partial Friend Class FormMain
 
     End Sub
     Private Sub mnuHomePage_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHomePage.Click
-        System.Diagnostics.Process.Start("http://www.timetable-vendor.example/")
+        Dim Url As String = "http://www.timetable-vendor.example/"
+        ' Mono hands no address to the desktop's browser as Windows does; on Linux xdg-open does.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", Url)
+        Else
+            System.Diagnostics.Process.Start(Url)
+        End If
     End Sub
     Private Sub mnuHelpVersion_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuVersion.Click
         Call DisplayVersion()

@@ -4,6 +4,10 @@ Module TTE
             ' A minimized form is restored first, or Show and Activate leave it minimized.
             If .WindowState = FormWindowState.Minimized Then .WindowState = FormWindowState.Normal
             .Show()
+            ' Mono leaves a form shown again behind the other MDI children while its list of them
+            ' has it in front, where BringToFront alone does nothing.
+            .SendToBack()
+            .BringToFront()
             .Activate()
         End With
     End Sub
@@ -13,6 +17,9 @@ Module TTE
         ' refers to forms by number.
         If FormDataA(QW).LoadF Then
             FormDataA(QW).Close()
+            ' Mono ignores that Close while a modal dialog is open (実授業時数の初期化), so the form
+            ' then closes as the user's close does.
+            If FormDataA(QW).Visible Then FormDataA(QW).FormData_FormClosing(Nothing, New FormClosingEventArgs(CloseReason.UserClosing, False))
             FormDataA(QW) = New FormData
             FormDataA(QW).FormNo = QW
         End If

@@ -575,7 +575,8 @@ End Module
 ''' The grid of the forms that handle its keys (Enter opens their own editor) or clear its selection
 ''' on Leave, as it behaves on Windows: under Mono a key the KeyDown handler has handled still goes
 ''' on to the grid's own processing (Enter moves the current cell down), and Leave comes while the
-''' grid keeps the focus.
+''' grid keeps the focus. Mono also moves the current cell and the selection to a cell pressed with
+''' the right button, after the MouseDown handlers have read them for their context menu.
 ''' </summary>
 Public Class DataGridViewKey
     Inherits DataGridView
@@ -586,5 +587,20 @@ Public Class DataGridViewKey
         ' Mono raises Leave when an MDI child that is already active is activated again, while the
         ' grid keeps the focus; the forms' Leave handlers would clear the selection.
         If Not Focused Then MyBase.OnLeave(e)
+    End Sub
+    Private KeptCell As DataGridViewCell, KeptCells As DataGridViewCell()
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        ' A right press keeps the cells as the handlers left them, as on Windows.
+        AddHandler MouseDown, AddressOf KeepSelection
+        MyBase.OnMouseDown(e)
+        RemoveHandler MouseDown, AddressOf KeepSelection
+        If e.Button <> MouseButtons.Right Then Exit Sub
+        If CurrentCell IsNot KeptCell Then CurrentCell = KeptCell
+        ClearSelection()
+        For Each C As DataGridViewCell In KeptCells : C.Selected = True : Next
+    End Sub
+    Private Sub KeepSelection(ByVal sender As Object, ByVal e As MouseEventArgs)
+        KeptCell = CurrentCell
+        KeptCells = SelectedCells.Cast(Of DataGridViewCell).ToArray
     End Sub
 End Class

@@ -35,6 +35,20 @@ Public Class LicenceTests
     End Sub
 
     <Fact>
+    Sub HomePageHandsTheAddressToTheDesktopsBrowser()
+        Dim Script As String = IO.Path.GetTempFileName(), Got As String = Script & ".url"
+        IO.File.WriteAllText(Script, "#!/bin/sh" & vbLf & "echo ""$1"" > " & Got & vbLf)
+        Process.Start("chmod", "+x " & Script).WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", Script)
+        ProgramFixture.UI(Sub() ProgramFixture.Main.mnuHomePage.PerformClick())
+        For I As Integer = 1 To 50
+            If IO.File.Exists(Got) AndAlso IO.File.ReadAllText(Got).Length > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal("http://www.timetable-vendor.example/", IO.File.ReadAllText(Got).Trim)
+    End Sub
+
+    <Fact>
     Sub UpdateCheckReportsTheServedVersionOrNoServer()
         Dim L As New HttpListener
         L.Prefixes.Add("http://127.0.0.1:8766/")

@@ -233,6 +233,30 @@ Public Class ModifyTests
     End Sub
 
     <Fact>
+    Sub AutoPlaceFromARightPressOnSelectedRowsPlacesEachOfThem()
+        ProgramFixture.Reset()
+        Dim M = ProgramFixture.Main, G As DataGridView = Nothing, P As Point
+        ProgramFixture.UI(Sub()
+                              ProgramFixture.Forms(Of FormUpKoma)().Close()
+                              ShowT()
+                              For Each H In {4, 5, 6}
+                                  Press(FT, 1, H)
+                                  Edit(M.mnuPopUp)
+                              Next
+                              ProgramFixture.CallPrivate(M, "MenuView_DropDownOpening", Nothing, EventArgs.Empty)
+                              M.mnuUpKoma.PerformClick()
+                              G = ProgramFixture.Forms(Of FormUpKoma)().DataGridView1
+                              SetSelectRows(G, 1, 3)
+                          End Sub)
+        ' The user's right press on a selected row, then a click on 自動代入 in the menu it opens.
+        ProgramFixture.ClickCell(G, 1, 0, 3)
+        ProgramFixture.UI(Sub() P = M.ContextMenuStripM.PointToScreen(Point.Add(M.pumUpKomaPush.Bounds.Location, New Size(10, 5))))
+        ProgramFixture.Xdo("mousemove", CStr(P.X), CStr(P.Y), "click", "1")
+        Assert.Contains("代入できないコマが出た時点で、コマの代入を中止しますか？", Messages)
+        ProgramFixture.UI(Sub() Assert.Equal(0, NUpKoma))
+    End Sub
+
+    <Fact>
     Sub CopyAddsAnUnplacedLessonAndScrapRemovesIt()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()

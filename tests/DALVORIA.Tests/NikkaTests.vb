@@ -434,6 +434,42 @@ Public Class NikkaTests
     End Sub
 
     <Fact>
+    Sub ADataWindowClosedAndAskedForAgainIsInFrontAndTakesTheClick()
+        ProgramFixture.Reset()
+        Dim G As DataGridView = Nothing
+        ProgramFixture.UI(Sub()
+                              Click(Main.mnuKanN)
+                              FormDataA(3).Close()
+                              ModifyTests.ShowT()
+                              Click(Main.mnuKanN)
+                              G = FormDataA(3).DataGridView1
+                              G.CurrentCell = G.Rows(0).Cells(0)
+                          End Sub)
+        ProgramFixture.ClickCell(G, 2, 0, 1)
+        ProgramFixture.UI(Sub() Assert.Equal(2, G.CurrentCell.RowIndex))
+    End Sub
+
+    <Fact>
+    Sub ClosingKeepsWhatTheShownDataWindowHeld()
+        ProgramFixture.Reset()
+        ProgramFixture.UI(Sub()
+                              Click(Main.mnuSetPlan)
+                              FormDataA(2).DataGridView1.RowHeadersWidth = 150
+                              FormDataA(2).Close()
+                              ' Mono's exit closes the data windows never shown, and those the main window has disposed.
+                              Dim Never As New FormData With {.FormNo = 2}, Gone As New FormData With {.FormNo = 2}
+                              Gone.Show()
+                              ModifyTests.ShowT()
+                              Gone.Dispose()
+                              For Each F In {Never, Gone}
+                                  F.FormData_FormClosing(F, New FormClosingEventArgs(CloseReason.MdiFormClosing, False))
+                              Next
+                              Never.Dispose()
+                              Assert.Equal(150, GetKeyInt("FormData2", "ColWidth0", 0))
+                          End Sub)
+    End Sub
+
+    <Fact>
     Sub StartJisuuRecountsTheActualHoursFromTheChosenDayToYesterday()
         ProgramFixture.Reset()
         Dim OldS(,) As Integer = Nothing, OldB(,) As Integer = Nothing, OldDays() As String = Nothing
@@ -441,6 +477,8 @@ Public Class NikkaTests
             ProgramFixture.UI(Sub()
                                   OldS = CType(JisuuS.Clone, Integer(,)) : OldB = CType(JisuuB.Clone, Integer(,))
                                   OldDays = {JisuuStartDay, JisuuLastDay}
+                                  Click(Main.mnuJisuu)
+                                  Dim Old As FormData = FormDataA(4)
                                   Dim Start As Date = Date.Parse(NowDay).AddDays(-7), Shown As Date
                                   Handlers.Enqueue(Sub(f)
                                                        With CType(f, FormStartJisuu)
@@ -451,6 +489,9 @@ Public Class NikkaTests
                                                    End Sub)
                                   ProgramFixture.CallPrivate(Main, "MenuTool_DropDownOpening", Main.MenuTool, EventArgs.Empty)
                                   Main.mnuStartJisuu.PerformClick()
+                                  ' The open window with the old counts is gone; the next one shows the new counts.
+                                  Assert.False(Old.Visible)
+                                  Assert.NotSame(Old, FormDataA(4))
                                   Assert.Equal(Date.Parse(NowDay), Shown)
                                   Assert.Equal(Start.ToString("yyyy/MM/dd"), JisuuStartDay)
                                   Assert.Equal(Date.Parse(NowDay).AddDays(-1).ToString("yyyy/MM/dd"), JisuuLastDay)

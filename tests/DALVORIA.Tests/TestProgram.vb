@@ -101,22 +101,28 @@ Public Class ProgramFixture
 
     ''' <summary>Clicks cell (R, C) of grid G (0-based) with mouse button B (1 left, 3 right), then types Keys (a character, or an xdotool key name).</summary>
     Shared Sub KeysInto(G As DataGridView, R As Integer, C As Integer, B As Integer, ParamArray Keys() As String)
-        Dim P As Point, Top As String = ""
+        Dim Top As String = ""
         UI(Sub()
                G.FindForm.Activate()
                G.CurrentCell = G.Rows(R).Cells(C)
                Top = If(G.FindForm.IsMdiChild, G.FindForm.MdiParent, G.FindForm).Handle.ToString
            End Sub)
+        ClickCell(G, R, C, B)
+        ' The keys go to the window, as a window manager gives it the keyboard on a click.
+        For Each K As String In Keys
+            Xdo(If(K.Length = 1, "type", "key"), "--window", Top, K)
+        Next
+    End Sub
+
+    ''' <summary>Clicks the middle of cell (R, C) of grid G with mouse button B on the screen, wherever the grid's window stands.</summary>
+    Shared Sub ClickCell(G As DataGridView, R As Integer, C As Integer, B As Integer)
+        Dim P As Point
         UI(Sub()
                Application.DoEvents()
                Dim Rc As Rectangle = G.GetCellDisplayRectangle(C, R, True)
                P = G.PointToScreen(New Point(Rc.X + Rc.Width \ 2, Rc.Y + Rc.Height \ 2))
            End Sub)
         Xdo("mousemove", CStr(P.X), CStr(P.Y), "click", CStr(B))
-        ' The keys go to the window, as a window manager gives it the keyboard on a click.
-        For Each K As String In Keys
-            Xdo(If(K.Length = 1, "type", "key"), "--window", Top, K)
-        Next
     End Sub
 
     ''' <summary>Clicks a menu item of the main window as a user does.</summary>
