@@ -588,19 +588,23 @@ Public Class DataGridViewKey
         ' grid keeps the focus; the forms' Leave handlers would clear the selection.
         If Not Focused Then MyBase.OnLeave(e)
     End Sub
-    Private KeptCell As DataGridViewCell, KeptCells As DataGridViewCell()
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
-        ' A right press keeps the cells as the handlers left them, as on Windows.
-        AddHandler MouseDown, AddressOf KeepSelection
+        If e.Button <> MouseButtons.Right Then
+            MyBase.OnMouseDown(e)
+            Exit Sub
+        End If
+        ' A right press keeps the cells as the form's handlers left them, as on Windows: a handler
+        ' added after theirs notes them before Mono moves them.
+        Dim Cell As DataGridViewCell = Nothing, Cells As DataGridViewCell() = Nothing
+        Dim Keep As MouseEventHandler = Sub(S, A)
+                                            Cell = CurrentCell
+                                            Cells = SelectedCells.Cast(Of DataGridViewCell).ToArray
+                                        End Sub
+        AddHandler MouseDown, Keep
         MyBase.OnMouseDown(e)
-        RemoveHandler MouseDown, AddressOf KeepSelection
-        If e.Button <> MouseButtons.Right Then Exit Sub
-        If CurrentCell IsNot KeptCell Then CurrentCell = KeptCell
+        RemoveHandler MouseDown, Keep
+        If CurrentCell IsNot Cell Then CurrentCell = Cell
         ClearSelection()
-        For Each C As DataGridViewCell In KeptCells : C.Selected = True : Next
-    End Sub
-    Private Sub KeepSelection(ByVal sender As Object, ByVal e As MouseEventArgs)
-        KeptCell = CurrentCell
-        KeptCells = SelectedCells.Cast(Of DataGridViewCell).ToArray
+        For Each C As DataGridViewCell In Cells : C.Selected = True : Next
     End Sub
 End Class
