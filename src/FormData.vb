@@ -174,12 +174,12 @@ Friend Class FormData
 		LoadF = True
 	End Sub
 	
-	Private Sub FormData_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
+	Friend Sub FormData_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 		SetFormOrder(FormNo + 10)
 		ActiveFormDataNo = FormNo
 	End Sub
 	
-	Private Sub FormData_Deactivate(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Deactivate
+	Friend Sub FormData_Deactivate(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Deactivate
 		' Commits any open editor before GetData copies the grid back.
 		GetText()
 		GetData(FormNo)

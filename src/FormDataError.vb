@@ -28,6 +28,8 @@ Friend Class FormDataError
         End If
     End Sub
     Private Sub FormDataError_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Mono closes at exit also an MDI child never shown, which holds no place to keep.
+        If Not LoadF Then Exit Sub
         SaveForm(Me)
         LoadF = False
     End Sub

@@ -79,6 +79,8 @@ Friend Class FormLabel
 
 	Private Sub FormLabel_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 		Dim P As String
+		' Mono closes at exit also an MDI child never shown, which holds no place to keep.
+		If Not LoadF Then Exit Sub
 
 		P = "FormLabel" & Mid(Str(LabelNo), 2)
 		Call SaveForm(Me, P)

@@ -199,6 +199,11 @@ Partial Friend Class FormMain
     ''' </summary>
     Private Sub FormMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
         ActiveFormModifyNo = Array.IndexOf({"FormModifyT", "FormModifyC", "FormModifyF", "FormModifyMT", "FormModifyMC", "FormUpKoma", "FormKomaData"}, ActiveMdiChild?.Name) + 1
+        ' The same holds for a data window shown again or switched to, and Mono may raise no Deactivate
+        ' for the data window left: their handlers run here where Mono passed them over.
+        Dim D As FormData = TryCast(ActiveMdiChild, FormData)
+        If ActiveFormDataNo > 0 AndAlso FormDataA(ActiveFormDataNo) IsNot D Then FormDataA(ActiveFormDataNo).FormData_Deactivate(Me, e)
+        If D IsNot Nothing AndAlso ActiveFormDataNo <> D.FormNo Then D.FormData_Activated(Me, e)
         MenuEdit_DropDownOpening(New Object(), New System.EventArgs())
     End Sub
     Private Sub FormMain_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

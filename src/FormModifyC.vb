@@ -174,6 +174,8 @@ Friend Class FormModifyC
   '-------------------------------------------------------------------------------
   Private Sub FormModifyC_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
     '-------------------------------------------------------------------------------
+    ' Mono closes at exit also an MDI child never shown, which holds no place to keep.
+    If Not LoadF Then Exit Sub
     SaveForm(Me)
     ' This is cleared so other screens stop keeping in step with a closed form.
     LoadF = False

@@ -128,6 +128,8 @@ Friend Class FormModifyF
     End Sub
 
     Private Sub FormModifyF_FormClosed(eventSender As Object, eventArgs As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' Mono closes at exit also an MDI child never shown, which holds no place to keep.
+        If Not LoadF Then Exit Sub
         Call SaveForm(Me, Nothing)
 
         LoadF = False

@@ -125,6 +125,8 @@ Friend Class FormModifyMC
         If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then Help.ShowHelp(FormMain, HelpFile, System.Windows.Forms.HelpNavigator.Topic, "クラス一覧表の表示.htm")
     End Sub
     Private Sub FormModifyMC_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Mono closes at exit also an MDI child never shown, which holds no place to keep.
+        If Not LoadF Then Exit Sub
         SaveForm(Me)
         LoadF = False
     End Sub

@@ -231,6 +231,8 @@ Friend Class FormModifyMT
     '　機　能 : ファイナライズ前
     '*********************************************************************************
     Private Sub FormModifyMT_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        ' Mono closes at exit also an MDI child never shown, which holds no place to keep.
+        If Not LoadF Then Exit Sub
         ' LoadF is cleared so a late Resize does not redraw a closed form.
         SaveForm(Me, Nothing)
         LoadF = False

@@ -38,6 +38,8 @@ Friend Class FormResult
     End Sub
 
     Private Sub FormResult_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Mono closes at exit also an MDI child never shown, which holds no place to keep.
+        If Not LoadF Then Exit Sub
         VBAll.SaveForm(Me, Nothing)
 
         LoadF = False

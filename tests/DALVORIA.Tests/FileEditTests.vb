@@ -242,6 +242,27 @@ Public Class FileEditTests
                           End Sub)
     End Sub
 
+    <Fact>
+    Sub ClosingAfterARefreshPassesOverTheWindowsTheRefreshMadeUnshown()
+        ProgramFixture.Reset()
+        ProgramFixture.UI(Sub()
+                              ' コマデータ and クラス時間表 closed by the user keep their widths and place.
+                              For Each F As Form In {ProgramFixture.Forms(Of FormKomaData)(), ProgramFixture.Forms(Of FormModifyC)()}
+                                  F.Close()
+                              Next
+                              SetKeyInt("FormKomaData", "ColWidth0", 77) : SetKeyInt("FormModifyC", "Left", 123)
+                              ' ラベル長の設定 refreshes every window, which makes both anew without showing them.
+                              RefreshFormAll()
+                              ' Mono's close of the main window closes every MDI child, and after a No they are closed.
+                              For Each F As Form In Main.MdiChildren
+                                  ProgramFixture.CallPrivate(F, "FireClosingEvents", CloseReason.MdiFormClosing, False)
+                              Next
+                              ProgramFixture.CallPrivate(ProgramFixture.Forms(Of FormModifyC)(), "OnFormClosed", New FormClosedEventArgs(CloseReason.UserClosing))
+                              Assert.Equal(77, GetKeyInt("FormKomaData", "ColWidth0", 0))
+                              Assert.Equal(123, GetKeyInt("FormModifyC", "Left", 0))
+                          End Sub)
+    End Sub
+
     ' ---- J6 – J8 ------------------------------------------------------------------------
 
     <Fact>

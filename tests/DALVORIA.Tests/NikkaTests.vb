@@ -450,6 +450,27 @@ Public Class NikkaTests
     End Sub
 
     <Fact>
+    Sub ADataWindowAskedForAgainIsTheOneTheEditAndPrintMenusServe()
+        ProgramFixture.Reset()
+        ProgramFixture.UI(Sub()
+                              Click(Main.mnuSetPlan)
+                              FormDataA(2).Close()
+                              ModifyTests.ShowT()
+                              Click(Main.mnuSetPlan)
+                              Dim G As DataGridView = FormDataA(2).DataGridView1
+                              SetSelectCells(G, 1, 1, 1, 1)
+                              ProgramFixture.CallPrivate(Main, "MenuEdit_DropDownOpening", Nothing, EventArgs.Empty)
+                              Main.mnuCopy.PerformClick()
+                              Assert.Equal(PlanD(1, 1) & vbCrLf, Clipboard.GetText)
+                              ' Reached again from another data window.
+                              Click(Main.mnuJisuu)
+                              Click(Main.mnuSetPlan)
+                              ProgramFixture.CallPrivate(Main, "MenuFile_DropDownOpening", Nothing, EventArgs.Empty)
+                              Assert.True(Main.mnuPrintData.Enabled)
+                          End Sub)
+    End Sub
+
+    <Fact>
     Sub ClosingKeepsWhatTheShownDataWindowHeld()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
