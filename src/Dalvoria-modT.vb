@@ -578,25 +578,31 @@ c0:
         For I = 1 To 4
             LoadF = FormDataA(I).LoadF
             If LoadF Then
-                FormDataA(I).Close()
                 ' A closed form is replaced by a new instance with its number set again, so later
-                ' LoadF checks see the new form.
-                FormDataA(I) = New FormData : FormDataA(I).FormNo = I
+                ' LoadF checks see the new form. ResetFormData closes it also where Mono ignores
+                ' Close (ラベル長の設定 and ラベル名の追加 call this with their dialog open).
+                ResetFormData(I)
             End If
         Next I
         For I = 1 To 3
             LoadF = FormLabelA(I).LoadF
             If LoadF Then
                 FormLabelA(I).Close()
+                ' Mono ignores that Close too while a dialog is open; the form then closes here as a
+                ' close does (its handler, then Dispose), and so do the three windows below.
+                If FormLabelA(I).Visible Then FormLabelA(I).FormLabel_FormClosed(Nothing, Nothing) : FormLabelA(I).Dispose()
                 FormLabelA(I) = New FormLabel : FormLabelA(I).LabelNo = I
             End If
         Next I
         LoadF = FormKomaData.LoadF
         If LoadF Then FormKomaData.Close()
+        If LoadF AndAlso FormKomaData.Visible Then FormKomaData.FormKomaData_FormClosed(Nothing, Nothing) : FormKomaData.Dispose()
         LoadF = FormUpKoma.LoadF
         If LoadF Then FormUpKoma.Close()
+        If LoadF AndAlso FormUpKoma.Visible Then FormUpKoma.FormUpKoma_FormClosed(Nothing, Nothing) : FormUpKoma.Dispose()
         LoadF = FormDataError.LoadF
         If LoadF Then FormDataError.Close()
+        If LoadF AndAlso FormDataError.Visible Then FormDataError.FormDataError_FormClosed(Nothing, Nothing) : FormDataError.Dispose()
         Call RefreshFormM()
     End Sub
 

@@ -27,7 +27,7 @@ Friend Class FormDataError
             Help.ShowHelp(FormMain, HelpFile, HelpNavigator.Topic, Me.Text & ".htm")
         End If
     End Sub
-    Private Sub FormDataError_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Friend Sub FormDataError_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Mono closes at exit also an MDI child never shown, which holds no place to keep.
         If Not LoadF Then Exit Sub
         SaveForm(Me)

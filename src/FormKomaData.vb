@@ -65,7 +65,7 @@ Friend Class FormKomaData
     End Sub
 
     ' Mono disposes an MDI child's grid before FormClosed, so the widths are kept on FormClosing.
-    Private Sub FormKomaData_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Friend Sub FormKomaData_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim i As Integer
         ' Mono closes at exit also an MDI child never shown, and on a restart one whose grid it has
         ' disposed; neither holds anything to keep.

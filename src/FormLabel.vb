@@ -77,7 +77,7 @@ Friend Class FormLabel
 		End If
 	End Sub
 
-	Private Sub FormLabel_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+	Friend Sub FormLabel_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 		Dim P As String
 		' Mono closes at exit also an MDI child never shown, which holds no place to keep.
 		If Not LoadF Then Exit Sub

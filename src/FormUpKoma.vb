@@ -72,7 +72,7 @@ Partial Friend Class FormUpKoma
     End Sub
 
     ' Mono disposes an MDI child's grid before FormClosed, so the widths are kept on FormClosing.
-    Private Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Friend Sub FormUpKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Mono closes at exit also an MDI child never shown, and on a restart one whose grid it has
         ' disposed; neither holds anything to keep.
         If Not LoadF OrElse IsDisposed Then Exit Sub

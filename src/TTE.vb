@@ -20,6 +20,9 @@ Module TTE
             ' Mono ignores that Close while a modal dialog is open (実授業時数の初期化), so the form
             ' then closes as the user's close does.
             If FormDataA(QW).Visible Then FormDataA(QW).FormData_FormClosing(Nothing, New FormClosingEventArgs(CloseReason.UserClosing, False))
+            ' Nor does Mono then raise its Deactivate, so the number of the active data window is
+            ' cleared here; the 編集 and print menus would otherwise read the new form never shown.
+            If ActiveFormDataNo = QW Then ActiveFormDataNo = 0
             FormDataA(QW) = New FormData
             FormDataA(QW).FormNo = QW
         End If

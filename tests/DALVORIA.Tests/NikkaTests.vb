@@ -498,7 +498,8 @@ Public Class NikkaTests
             ProgramFixture.UI(Sub()
                                   OldS = CType(JisuuS.Clone, Integer(,)) : OldB = CType(JisuuB.Clone, Integer(,))
                                   OldDays = {JisuuStartDay, JisuuLastDay}
-                                  Click(Main.mnuJisuu)
+                                  ' Shown again, the window is the one the 編集 menu serves when the dialog replaces it.
+                                  Click(Main.mnuJisuu) : FormDataA(4).Close() : ModifyTests.ShowT() : Click(Main.mnuJisuu)
                                   Dim Old As FormData = FormDataA(4)
                                   Dim Start As Date = Date.Parse(NowDay).AddDays(-7), Shown As Date
                                   Handlers.Enqueue(Sub(f)
@@ -513,6 +514,8 @@ Public Class NikkaTests
                                   ' The open window with the old counts is gone; the next one shows the new counts.
                                   Assert.False(Old.Visible)
                                   Assert.NotSame(Old, FormDataA(4))
+                                  Assert.Equal(0, ActiveFormDataNo)
+                                  ProgramFixture.CallPrivate(Main, "MenuEdit_DropDownOpening", Nothing, EventArgs.Empty)
                                   Assert.Equal(Date.Parse(NowDay), Shown)
                                   Assert.Equal(Start.ToString("yyyy/MM/dd"), JisuuStartDay)
                                   Assert.Equal(Date.Parse(NowDay).AddDays(-1).ToString("yyyy/MM/dd"), JisuuLastDay)

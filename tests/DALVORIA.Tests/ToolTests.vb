@@ -61,19 +61,33 @@ Public Class ToolTests
     <Fact>
     Sub J62LabelLengthsOutsideTheRangeAreRefusedAndNewOnesApplied()
         ProgramFixture.Reset()
+        Dim Plan As FormData = Nothing, Names As FormLabel = Nothing
+        ProgramFixture.UI(Sub()
+                              Main.mnuSetPlan.PerformClick() : Plan = FormDataA(2)
+                              Main.mnuLabelT.PerformClick() : Names = FormLabelA(1)
+                          End Sub)
+        ' A week typed into the plan window, which the refresh under the dialog closes (Mono ignores Close then).
+        ProgramFixture.KeysInto(Plan.DataGridView1, 0, 0, 1, "x")
+        ProgramFixture.UI(Sub() Plan.ActiveControl.Text = "B")
+        ProgramFixture.Xdo("key", "Return")
         ProgramFixture.UI(Sub()
                               Dim T0 As Integer = LenT
                               Handle(Of FormLabelLen)(Sub(L)
                                                    L.txtLenT.Text = "13"
                                                    L.btnOK.PerformClick()
                                                    Assert.True(L.Visible)
-                                                   L.txtLenT.Text = "8"
+                                                   L.txtLenT.Text = "9"
                                                    L.btnOK.PerformClick()
                                                End Sub)
                               Main.mnuSetLabelLength.PerformClick() : Check()
                               Assert.Equal({ErrOutNum}, Messages)
-                              Assert.Equal(8, LenT)
-                              Assert.Equal(8, LenDT)
+                              Assert.Equal(9, LenT)
+                              Assert.Equal(9, LenDT)
+                              Assert.Equal("B", PlanD(1, 1))
+                              Assert.False(Plan.Visible)
+                              Assert.NotSame(Plan, FormDataA(2))
+                              Assert.True(Names.IsDisposed)
+                              PlanD(1, 1) = "A"
                               LenT = T0 : SetLabelLen() : SetTTD() : RefreshFormAll()
                           End Sub)
     End Sub
