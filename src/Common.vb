@@ -795,14 +795,16 @@ Module Common
 
     '画面上の文字書き込み
     Public Sub PrintD(ByVal X As Integer, ByVal Y As Integer, ByVal Color1 As Integer, ByVal A As String)
-        Dim CBrush As New SolidBrush(ColorTranslator.FromOle(Color1))
-        GraphicsA.DrawString(A, ScreenFont, CBrush, CharLeft + X * CharWidth, CharTop + Y * CharHeight)
+        Using CBrush As New SolidBrush(ColorTranslator.FromOle(Color1))
+            GraphicsA.DrawString(A, ScreenFont, CBrush, CharLeft + X * CharWidth, CharTop + Y * CharHeight)
+        End Using
     End Sub
 
     'Boxの描画
     Public Sub FillBox(ByVal GX1 As Integer, ByVal GY1 As Integer, ByVal GX2 As Integer, ByVal GY2 As Integer, ByVal Color1 As Integer)
-        Dim CBrush As New SolidBrush(ColorTranslator.FromOle(Color1))
-        GraphicsA.FillRectangle(CBrush, GX1, GY1, GX2 - GX1 + 1, GY2 - GY1 + 1)
+        Using CBrush As New SolidBrush(ColorTranslator.FromOle(Color1))
+            GraphicsA.FillRectangle(CBrush, GX1, GY1, GX2 - GX1 + 1, GY2 - GY1 + 1)
+        End Using
     End Sub
 
     'フォームの名前を全学用にする
