@@ -412,8 +412,8 @@ Partial Module DALVORIA
             SetDoM(18, GG)
             DisplayAllTable()
         End If
-        If M > 0 Then
-            GG = M.ToString & "コマを貼り付けできませんでした。"
+        If M + KN > 0 Then
+            GG = (M + KN).ToString & "コマを貼り付けできませんでした。"
             If KN > 0 Then GG = GG & vbCrLf & "未代入コマが多過ぎます。"
             MsgOkE(GG)
         End If
@@ -462,8 +462,8 @@ Partial Module DALVORIA
                     H = I
                     For M = 0 To DLN(I)
                         .Rows(N2 - 1).Cells(3).Value = "1"
-                        N2 = N2 + DBQ(H)
-                        H = H + DBQ(H)
+                        N2 = N2 + DBQ(H) + 1
+                        H = H + DBQ(H) + 1
                     Next M
                 End If
             Next N
