@@ -42,6 +42,7 @@ Partial Module DALVORIA
             GraphicsA.DrawLine(DrawPen, X1, YH, X2, YH)
 			YH = YH + KomaH * CharHeight
 		Next j
+		DrawPen.Dispose()
 		XT = 4
 		For i = DayTop To DayBottom
 			Color = TitleColor
@@ -77,6 +78,7 @@ Partial Module DALVORIA
             GraphicsA.DrawLine(DrawPen, XL, Y1, XL, Y2)
 			XL = XL + KomaL * CharWidth
 		Next i
+		DrawPen.Dispose()
 	End Sub
 	
 	Public Sub GetPos(ByVal X As Integer, ByVal Y As Integer, ByRef D As Integer, ByRef H As Integer)
