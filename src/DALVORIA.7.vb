@@ -286,12 +286,14 @@ Partial Module DALVORIA
         Dim filename As String
         filename = IO.Path.Combine(ComPath, "TTNB.dat")
         Try
-            IO.File.Delete(filename)
-            FileStreamA = New IO.FileStream(filename, IO.FileMode.Create, IO.FileAccess.Write)
+            FileStreamA = New IO.FileStream(filename & ".tmp", IO.FileMode.Create, IO.FileAccess.Write)
             PutLine(Password)
             FileStreamA.Close()
-        Catch
+            IO.File.Delete(filename)
+            IO.File.Move(filename & ".tmp", filename)
+        Catch ex As Exception
             If FileStreamA IsNot Nothing Then FileStreamA.Close()
+            FileSaveError(filename, ex)
         End Try
     End Sub
 
