@@ -472,6 +472,7 @@ Partial Module DALVORIA
             If ChangedKansuuF Then SaveKansuu()
             If ChangedBaseDataF Then SaveBaseData()
             If ChangedNikkaF Then SaveNikka(True, 1, 1, "")
+            If ChangedPlanF Or ChangedJisuuF Or ChangedKansuuF Or ChangedBaseDataF Then Throw New IOException("データの保存に失敗しました。")
             MsgOkI("移行作業は正常に終了しました。" & vbCrLf & "『日課番＋』を再起動します。")
             ' The flag is set before Application.Restart.
             RestartF = True
