@@ -316,7 +316,10 @@ BackStep:
                                                 End If
                                                 T = VBMy.DAT(Top)
                                                 V = VBMy.TTable(T, D, H)
-                                                If CheckKantoku(V, T, D, H) Then Return
+                                                If CheckKantoku(V, T, D, H) Then
+                                                    DUnDo()
+                                                    Return
+                                                End If
                                                 Up1(V, T, D, H)
                                                 RDD(KP) = 1
                                             End If
@@ -363,7 +366,10 @@ BackStep:
                                                 End If
                                                 T = VBMy.DAT(Top)
                                                 V = VBMy.TTable(T, D, H)
-                                                If CheckKantoku(V, T, D, H) Then Return
+                                                If CheckKantoku(V, T, D, H) Then
+                                                    DUnDo()
+                                                    Return
+                                                End If
                                                 Up1(V, T, D, H)
                                                 RDD(KP) = 1
                                             End If
