@@ -233,7 +233,10 @@ Public Class FormAbsentOne
                     Abs(I, jDay) = DateDiff(DateInterval.Day, Date.Parse(StartDay), Now) + 1
                     Abs(I, jReason) = 0
                     AppendAbsAll(I)
+                    Dim SaveNo As Integer = ViewNo
+                    ViewNo = I - 1
                     Call SetData1(I)
+                    ViewNo = SaveNo
                     ChangedF = True
                 End If
             End If
