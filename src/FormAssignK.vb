@@ -81,6 +81,8 @@ Friend Class FormAssignK
         If ColND < 1 Then ColND = 1
         RowND = NHour
         ' Sized for ColND + 1 columns so the partial column ColC also fits.
+        Graphics1.Dispose()
+        Bitmap1.Dispose()
         Bitmap1 = New Bitmap((3 + KomaL + KomaL * (ColND + 1)) * CharWidth + 5, (1 + 2 * (RowND + 1)) * CharHeight + 5)
         Graphics1 = Graphics.FromImage(Bitmap1)
         If ColND < 1 Then ColND = 1
@@ -310,6 +312,8 @@ Friend Class FormAssignK
                 PrintD(X, Y, FC, UStr(GetCName(SC), LenK))
                 PrintD(X, Y + 1, FC, UStr(SName(DAS(SC)), LenK))
         End Select
+        PN.Dispose()
+        CR.Dispose()
     End Sub
     Private Sub DrawFrame(ByRef ColND As Integer, ByRef NHour As Integer, ByRef KomaL As Integer, ByRef KomaH As Integer)
         Dim CR As System.Drawing.Pen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(LineColor))
@@ -334,6 +338,7 @@ Friend Class FormAssignK
             GraphicsA.DrawLine(CR, LineLeft, y1, x2, y1)
             y1 = y1 + KomaH * CharHeight
         Next I
+        CR.Dispose()
     End Sub
     ''' <summary>
     ''' R is an absolute column; R1 = 1 is the first scrolled column after the fixed TKan(0) column.
@@ -354,6 +359,9 @@ Friend Class FormAssignK
         GraphicsA.DrawRectangle(CR, X1, Y1, W, H)
         GraphicsA = Picture1.CreateGraphics
         GraphicsA.DrawRectangle(CR, X1, Y1, W, H)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        CR.Dispose()
     End Sub
     Private Sub PRight(ByRef ColP As Integer)
         '十字カーソルを一つ右へ動かす
