@@ -78,6 +78,8 @@ Friend Class FormAssignKan
 		
 		RowND = NHour
 		' Sized for ColND + 1 columns so the extra column ColC fits.
+		Graphics1.Dispose()
+		Bitmap1.Dispose()
 		Bitmap1 = New System.Drawing.Bitmap((3 + KomaL + KomaL * (ColND + 1)) * CharWidth + 5, (1 + 2 * (RowND + 1)) * CharHeight + 5)
 		Graphics1 = System.Drawing.Graphics.FromImage(Bitmap1)
 		If ColND < 1 Then
@@ -324,8 +326,9 @@ Friend Class FormAssignKan
 		
 		Call FillBox(X0, Y0, X1, Y1, BG_Color)
 		
-		myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(FrameColor))
-		GraphicsA.DrawRectangle(myPen, X0, Y0, X1 - X0, Y1 - Y0)
+		Using cellPen As New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(FrameColor))
+			GraphicsA.DrawRectangle(cellPen, X0, Y0, X1 - X0, Y1 - Y0)
+		End Using
 
 		Select Case Code
 			Case Is > 0
@@ -371,6 +374,7 @@ Friend Class FormAssignKan
 			YY = YY + KomaH * CharHeight
 		Next H
 		
+		myPen.Dispose()
 	End Sub
 	
 	''' <summary>
@@ -390,8 +394,10 @@ Friend Class FormAssignKan
 		myPen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(C1))
 		GraphicsA = Graphics1
 		GraphicsA.DrawRectangle(myPen, X, Y, Width, Height)
-		GraphicsA = Picture1.CreateGraphics()
-		GraphicsA.DrawRectangle(myPen, X, Y, Width, Height)
+		Using picGraphics As System.Drawing.Graphics = Picture1.CreateGraphics()
+			picGraphics.DrawRectangle(myPen, X, Y, Width, Height)
+		End Using
+		myPen.Dispose()
 	End Sub
 	''' <summary>
 	''' Setting HScroll1.Value raises ValueChanged, which redraws the table from the new ColA.
