@@ -8,6 +8,7 @@ Partial Public Class FormCheckPassword
         ' The dialog always opens in read-only mode, so the password box stays disabled until full
         ' access is chosen.
         optReadOnly.Checked = True
+        WriteOkF = False
 
         btnOK.Select()
 
@@ -56,6 +57,7 @@ Partial Public Class FormCheckPassword
             ' Either the stored password or the product number grants full access.
             If WPW = Password Or WPW = ProductNo Then
             Else
+                WriteOkF = False
                 MsgOkE("パスワードが間違っています。")
                 TextBox1.Select()
                 Exit Sub
