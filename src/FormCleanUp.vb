@@ -180,7 +180,7 @@ Public Class FormCleanUp
         End If
 
         '必要教師表の校正---------------------------------
-        For TT = 1 To NT
+        For TT = NT To 1 Step -1
             If Check(TT) = False Then
                 For N1 = 1 To NT
                     If TNo(N1) = TT Then
@@ -247,7 +247,7 @@ Public Class FormCleanUp
                         N1 = TKTable(TT, iDay1, Jigen1)
                         If N1 < 0 Then
                             N1 = New_no(-N1)
-                            TTable(N1, iDay1, Jigen1) = TT + 1
+                            TKTable(N1, iDay1, Jigen1) = TT + 1
                             TKTable(TT, iDay1, Jigen1) = -N1
                         End If
                     Next Jigen1
@@ -272,7 +272,7 @@ Public Class FormCleanUp
             Check(DAF(N1)) = True
         Next N1
 
-        For N2 = 1 To NF
+        For N2 = NF To 1 Step -1
             If Not Check(N2) Then
                 For N1 = 1 To NF
                     If FNo(N1) = N2 Then
