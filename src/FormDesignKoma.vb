@@ -46,7 +46,7 @@ Friend Class FormDesignKoma
     ''' </summary>
     Dim KomaColor(ListN) As Integer
 
-    Dim Bitmap1 As New Bitmap(63 * CharWidth + 5, MovedT * CharHeight + 5)
+    Dim Bitmap1 As New Bitmap((3 + (MovedF + 1) * ND) * CharWidth + 5, MovedT * CharHeight + 5)
     Dim Graphics1 As Graphics = Graphics.FromImage(Bitmap1)
 
     Private Sub FormDesignKoma_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -125,6 +125,11 @@ Friend Class FormDesignKoma
 
     Private Sub FormDesignKoma_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         SaveForm(Me, Nothing)
+    End Sub
+
+    Private Sub FormDesignKoma_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        Graphics1.Dispose()
+        Bitmap1.Dispose()
     End Sub
     'コマの幅の変更
 
@@ -461,6 +466,7 @@ Friend Class FormDesignKoma
         DrawPos(2, 4)
         DrawPos(2, 5)
 
+        Pen1.Dispose()
         Picture1.Refresh()
 
     End Sub
@@ -498,6 +504,7 @@ Friend Class FormDesignKoma
         W = KomaL1 * CharWidth - 2
         H0 = 2 * CharHeight - 2
         GraphicsA.DrawRectangle(Pen1, X0, Y0, W, H0)
+        Pen1.Dispose()
     End Sub
 
     Private Sub Picture1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Picture1.Paint
