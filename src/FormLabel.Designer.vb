@@ -159,7 +159,7 @@ Partial Class FormLabel
         Me.pumMoveLabel.Name = "pumMoveLabel"
         Me.pumMoveLabel.Size = New System.Drawing.Size(158, 22)
         Me.pumMoveLabel.Tag = ""
-        Me.pumMoveLabel.Text = "順序の変更(&S)"
+        Me.pumMoveLabel.Text = "順序の変更(&M)"
         '
         'pumGNonKantoku
         '
