@@ -455,6 +455,8 @@ Public Class FormLabelAppend
                 CA = DataGridView1.CurrentCell.Value
                 If CA > "" Then
                     ComboBoxA.Text = CA
+                Else
+                    ComboBoxA.Text = ""
                 End If
                 ' The list opens so an entry can be picked at once.
                 ComboBoxA.DroppedDown = True
@@ -523,6 +525,8 @@ Public Class FormLabelAppend
         Dim CP1 As String
         Dim CP2 As String
         GetSelectCells(DataGridView1, SI, SJ, SIZ, SJZ)
+        ' Only copy may touch the rows that hold existing labels.
+        If Index <> 2 And SI < IB Then Exit Sub
         RN = SIZ - SI + 1
         CN = SJZ - SJ + 1
         Select Case Index
@@ -686,9 +690,10 @@ Public Class FormLabelAppend
                 Next J
             Next I
         End With
-        ' Scrolls to the first new row and makes it current, ready for typing.
-        SetTopRow(DataGridView1, IB)
-        DataGridView1.CurrentCell = DataGridView1.Rows(IB - 1).Cells(0)
+        ' Scrolls to the first new row and makes it current, ready for typing; with every row
+        ' taken, to the last row.
+        SetTopRow(DataGridView1, Math.Min(IB, MMax))
+        DataGridView1.CurrentCell = DataGridView1.Rows(Math.Min(IB, MMax) - 1).Cells(0)
         ' Loading the grid does not count as a user change.
         ChangeF = False
     End Sub
