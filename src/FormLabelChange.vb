@@ -1,10 +1,10 @@
 Public Class FormLabelChange
     Public LabelNo As Integer
     ''' <summary>
-    ''' Filled when the form is constructed, so these counts are the ones current at that moment,
-    ''' not at Load. Index 0 is unused; LabelNo runs from 1 to 6.
+    ''' Filled at each Load, as the one dialog is shown again after labels are added. Index 0 is
+    ''' unused; LabelNo runs from 1 to 6.
     ''' </summary>
-    Dim DataN() As Integer = {0, NT, NC, NF, NS, NB, NR}
+    Dim DataN() As Integer
     Dim DataName() As String = {"", "教師", "クラス", "特別教室", "科目", "選択科目", "選択クラス"}
 
     Private Sub FormLabelChange_Load( _
@@ -13,6 +13,7 @@ Public Class FormLabelChange
             Handles MyBase.Load
         Dim FormName As String = Me.Name
         Dim MTitleN As String = DataName(LabelNo)
+        DataN = New Integer() {0, NT, NC, NF, NS, NB, NR}
 
         DataGridView1.Font = ScreenFont
         Text = MTitleN & "名の変更"
