@@ -99,8 +99,10 @@ Partial Friend Class FormMain
         CharHeight = ScreenFont.Height + 5
         ' MeasureString pads every result, so measuring "AA" and "A" and taking the difference
         ' cancels the padding and leaves the width of one character.
-        CharWidth = CreateGraphics.MeasureString("AA", ScreenFont).Width - _
-                    CreateGraphics.MeasureString("A", ScreenFont).Width
+        Using G As Graphics = CreateGraphics()
+            CharWidth = G.MeasureString("AA", ScreenFont).Width - _
+                        G.MeasureString("A", ScreenFont).Width
+        End Using
         LineLeft = 0
         LineTop = 0
         ' Shifts text half a character to the left; for a character width of 8 this gives -4.
@@ -153,7 +155,7 @@ Partial Friend Class FormMain
                 If WW > "" Then
                     SaveSetting(ProjectSubFolder, "FormProduct", "PW", "")
                     MsgOkI("安全性確保のため、パスワードの省略はできなくなりました。")
-                    mnuAutoPass.Checked = True
+                    mnuAutoPass.Checked = False
                 End If
 
                 FormCheckPassword.ShowDialog()
