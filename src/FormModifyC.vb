@@ -119,6 +119,10 @@ Friend Class FormModifyC
     HScroll2.Width = Picture2.Width
     ' The bitmaps are rebuilt for the current font and day count, and the Paint handlers copy them
     ' to the screen.
+    Graphics1.Dispose()
+    Graphics2.Dispose()
+    Bitmap1.Dispose()
+    Bitmap2.Dispose()
     Bitmap1 = New Bitmap((3 + KomaL * DispDays) * CharWidth + 5, 22 * CharHeight + 5)
     Bitmap2 = New Bitmap((7 + KomaL * UpKomaCols) * CharWidth + 5, 3 * CharHeight + 5)
     Graphics1 = Graphics.FromImage(Bitmap1)
@@ -1512,6 +1516,7 @@ Friend Class FormModifyC
     FillBox(X1, Y1, X2, Y2, DC)
     Dim MyPen As New Pen(System.Drawing.ColorTranslator.FromOle(BC))
     GraphicsA.DrawRectangle(MyPen, X1, Y1, X2 - X1, Y2 - Y1)
+    MyPen.Dispose()
     I = A Mod 10000
     Select Case A
       Case Is > 0
@@ -1692,11 +1697,13 @@ Friend Class FormModifyC
     GraphicsA = Graphics1
     GraphicsA.DrawRectangle(MyPen, X1, Y1, Width, Height)
     '----
-    GraphicsA = Picture1.CreateGraphics()
-    ' This leaves GraphicsA on Picture1's screen surface. The drawing routines here set GraphicsA
-    ' again before they draw.
-    GraphicsA.DrawRectangle(MyPen, X1, Y1, Width, Height)
+    Using ScreenG As Graphics = Picture1.CreateGraphics()
+      ' This leaves GraphicsA on Bitmap1. The drawing routines here set GraphicsA
+      ' again before they draw.
+      ScreenG.DrawRectangle(MyPen, X1, Y1, Width, Height)
+    End Using
     '-------------------------------------------------------------------------------
+    MyPen.Dispose()
   End Sub
   '-------------------------------------------------------------------------------
   Private Sub DrawPosK(ByVal R As Integer, ByVal Color1 As Integer)
@@ -1718,9 +1725,11 @@ Friend Class FormModifyC
     GraphicsA = Graphics2
     GraphicsA.DrawRectangle(MyPen, X1, Y1, Width, Height)
     '----
-    GraphicsA = Picture2.CreateGraphics
-    GraphicsA.DrawRectangle(MyPen, X1, Y1, Width, Height)
+    Using ScreenG As Graphics = Picture2.CreateGraphics
+      ScreenG.DrawRectangle(MyPen, X1, Y1, Width, Height)
+    End Using
     '-------------------------------------------------------------------------------
+    MyPen.Dispose()
   End Sub
   '-------------------------------------------------------------------------------
   Private Sub KRight()
