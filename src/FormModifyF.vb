@@ -80,6 +80,10 @@ Friend Class FormModifyF
         Picture2.Width = Picture1.Width
         Picture2.Height = Picture1.Height
 
+        Graphics1.Dispose()
+        Graphics2.Dispose()
+        Bitmap1.Dispose()
+        Bitmap2.Dispose()
         Bitmap1 = New Bitmap((3 + 6 * DispDays) * CharWidth + 5, 12 * CharHeight + 5)
         Bitmap2 = New Bitmap((3 + 6 * DispDays) * CharWidth + 5, 12 * CharHeight + 5)
         Graphics1 = Graphics.FromImage(Bitmap1)
@@ -369,8 +373,8 @@ Friend Class FormModifyF
         End With
 
         ' Base data is flagged only on a real change.
-        If FKyoyou(PosF) <> N Then
-            FKyoyou(PosF) = N
+        If FKyoyou(CurrentF) <> N Then
+            FKyoyou(CurrentF) = N
             ChangedBaseDataF = True
         End If
     End Sub
@@ -539,7 +543,7 @@ Friend Class FormModifyF
     Private Sub ProtectF(PosF As Integer, D As Integer, H As Integer)
         Dim I, M, X1, X2, Y1, Y2, DoNo As Integer
 
-        Call CancelMarkedKoma(FNo(PosF))
+        Call CancelMarkedKoma(PosF)
 
         If H > DayHour(D) Then Exit Sub
 
@@ -757,6 +761,9 @@ Friend Class FormModifyF
 
         GraphicsA = Picture1.CreateGraphics()
         GraphicsA.DrawRectangle(P, X, Y, W, L)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        P.Dispose()
     End Sub
     ''' <summary>
     ''' Remembers the slot in SD, SH for GetText and places Text2 over that cell in Picture2.
