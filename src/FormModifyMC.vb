@@ -80,7 +80,7 @@ Friend Class FormModifyMC
         End If
         ' Switching orientation swaps rows and columns, so the cursor and scroll origin go back to
         ' the top-left.
-        If DHChangeF Then ColP = 1 : RowP = 1 : ColA = 1 : RowA = 1 'コードで変化させている
+        If DHChangeF Then ColP = 1 : RowP = 1 : ColA = 1 : RowA = 1 : HScroll1.Value = 1 : VScroll1.Value = 1 'コードで変化させている
         DataL = KomaL : DataH = 2
         CellL = DataL : CellH = DataH
         Picture1.Width = ClientRectangle.Width - VScroll1.Width 'ピクチャーボックスの幅と高さ
@@ -107,8 +107,10 @@ Friend Class FormModifyMC
         If UpKomaCols < 1 Then UpKomaCols = 1
         ' The bitmaps hold one more column and row than fit, because DisplayTable also draws the
         ' partly visible cell after ColB and RowB.
-        Bitmap1 = New System.Drawing.Bitmap((3 + KomaL * (ColND + 1)) * CharWidth + 5, (1 + 2 * (RowND + 1)) * CharHeight + 5)
-        Bitmap2 = New System.Drawing.Bitmap((7 + KomaL * (ColND + 1)) * CharWidth + 5, 3 * CharHeight + 5)
+        Graphics1.Dispose() : Graphics2.Dispose()
+        Bitmap1.Dispose() : Bitmap2.Dispose()
+        Bitmap1 = New System.Drawing.Bitmap((FixL + KomaL * (ColND + 1)) * CharWidth + 5, (1 + 2 * (RowND + 1)) * CharHeight + 5)
+        Bitmap2 = New System.Drawing.Bitmap((7 + KomaL * (UpKomaCols + 1)) * CharWidth + 5, 3 * CharHeight + 5)
         Graphics1 = System.Drawing.Graphics.FromImage(Bitmap1)
         Graphics2 = System.Drawing.Graphics.FromImage(Bitmap2)
         ' The scroll bars have Minimum 1 and LargeChange equal to the visible count. The highest
@@ -619,7 +621,7 @@ Friend Class FormModifyMC
         Dim Hason As Integer, F As Integer, X As Integer
         Dim Y As Integer, X2 As Integer, Y2 As Integer
         Dim L As Integer, DC1 As Integer, DC2 As Integer, B As Integer, BC As Integer, BQ As Integer
-        ' Reset because DrawPos and DrawPosK leave GraphicsA on a screen surface.
+        ' Reset because DrawPosK and other drawing leave GraphicsA on another surface.
         GraphicsA = Graphics1
         ' Hason, F and X receive the class, day and period here. F and X must feed the CTableA
         ' lookup before X is reused as a pixel position further down.
@@ -659,7 +661,7 @@ Friend Class FormModifyMC
                             ForeColor2 = MovedForeColor2
                             BackColor = MovedBackColor
                         End If
-                    Case 0, -1
+                    Case 0, -1, -2
                         '禁止、不在の場合
                         ForeColor = PicForeColor
                         ForeColor2 = PicForeColor
@@ -680,6 +682,7 @@ Friend Class FormModifyMC
         FillBox(X, Y, X2, Y2, BackColor)
         Dim PC As New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(L))
         GraphicsA.DrawRectangle(PC, X, Y, X2 - X, Y2 - Y)
+        PC.Dispose()
         '文字出力
         Select Case C
             Case Is > 0 '存在コマ
@@ -907,6 +910,7 @@ Friend Class FormModifyMC
                 Y = Y + CellH
             Next Row
         End If
+        PC.Dispose()
     End Sub
     Private Sub DrawFrameK()
         '枠の表示
@@ -923,6 +927,7 @@ Friend Class FormModifyMC
             GraphicsA.DrawLine(PC, X, Y1, X, Y2)
             X = X + KomaL * CharWidth
         Next I
+        PC.Dispose()
     End Sub
     Private Sub DrawPos(ByVal I As Integer, ByVal J As Integer, ByVal Color1 As Integer)
         '現在位置のカーソルを表示する
@@ -937,12 +942,13 @@ Friend Class FormModifyMC
         Y1 = LineTop + FixHeight + Row * CellHeight + 1
         W = CellWidth - 2 : H = CellHeight - 2
         ' The cursor is drawn into the bitmap so it survives the next Paint, and onto the screen
-        ' so it appears at once. GraphicsA is left pointing at the screen surface, so drawing code
-        ' resets GraphicsA before use.
+        ' so it appears at once. GraphicsA is left pointing at the bitmap.
         GraphicsA = Graphics1
         GraphicsA.DrawRectangle(PC, X1, Y1, W, H)
-        GraphicsA = Picture1.CreateGraphics
-        GraphicsA.DrawRectangle(PC, X1, Y1, W, H)
+        Using G As Graphics = Picture1.CreateGraphics
+            G.DrawRectangle(PC, X1, Y1, W, H)
+        End Using
+        PC.Dispose()
     End Sub
     Private Sub GetPos(ByVal X As Integer, ByVal Y As Integer, ByRef I As Integer, ByRef J As Integer)
         '位置計算
@@ -1017,8 +1023,10 @@ Friend Class FormModifyMC
         W = KomaL * CharWidth - 2 : H = 3 * CharHeight - 2
         GraphicsA = Graphics2
         GraphicsA.DrawRectangle(PC, X1, Y1, W, H)
-        GraphicsA = Picture2.CreateGraphics
-        GraphicsA.DrawRectangle(PC, X1, Y1, W, H)
+        Using G As Graphics = Picture2.CreateGraphics
+            G.DrawRectangle(PC, X1, Y1, W, H)
+        End Using
+        PC.Dispose()
     End Sub
     Private Sub GetPosK(ByVal X As Integer, ByVal KomaA As Integer, ByRef K1 As Integer)
         '位置計算
