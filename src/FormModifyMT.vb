@@ -137,6 +137,8 @@ Friend Class FormModifyMT
             RowP = 1
             ColA = 1
             RowA = 1
+            HScroll1.Value = 1
+            VScroll1.Value = 1
         End If
         DataL = KomaL
         DataH = 2
@@ -180,9 +182,13 @@ Friend Class FormModifyMT
         UpKomaCols = (Picture1.ClientRectangle.Width \ CharWidth - 7) \ CellL        '上部テーブルの１ページの科目数
         If UpKomaCols < 1 Then UpKomaCols = 1
         ' Room is left for ColND + 1 cells so the partly visible column ColC fits. For example,
-        ' KomaL 8, ColND 11 and CharWidth 6 give (3 + 96) * 6 + 5 = 599 px.
-        Bitmap1 = New System.Drawing.Bitmap((3 + KomaL * (ColND + 1)) * CharWidth + 5, (1 + 2 * (RowND + 1)) * CharHeight + 5)
-        Bitmap2 = New System.Drawing.Bitmap((7 + KomaL * (ColND + 1)) * CharWidth + 5, 3 * CharHeight + 5)
+        ' FixL 6, KomaL 8, ColND 11 and CharWidth 6 give (6 + 96) * 6 + 5 = 617 px.
+        Graphics1.Dispose()
+        Graphics2.Dispose()
+        Bitmap1.Dispose()
+        Bitmap2.Dispose()
+        Bitmap1 = New System.Drawing.Bitmap((FixL + KomaL * (ColND + 1)) * CharWidth + 5, (1 + 2 * (RowND + 1)) * CharHeight + 5)
+        Bitmap2 = New System.Drawing.Bitmap((7 + KomaL * (UpKomaCols + 1)) * CharWidth + 5, 3 * CharHeight + 5)
         Graphics1 = System.Drawing.Graphics.FromImage(Bitmap1)
         Graphics2 = System.Drawing.Graphics.FromImage(Bitmap2)
 
@@ -924,7 +930,7 @@ Friend Class FormModifyMT
         Dim S As String
         Dim X1, XI, Y1, YI, X2, Y2, K, T1, D1, H1, N As Integer
 
-        ' DrawPos and DrawPosK leave GraphicsA on a control surface, so it is reset to the grid
+        ' DrawPosK leaves GraphicsA on the strip bitmap, so it is reset to the grid
         ' bitmap here.
         GraphicsA = Graphics1
         N = GetTTable(I, J, T1, D1, H1)
@@ -994,6 +1000,7 @@ Friend Class FormModifyMT
         FillBox(X2, Y2, XI + CellWidth - 2, YI + CellHeight - 2, color4)
         Dim Pn1 As New Drawing.Pen(System.Drawing.ColorTranslator.FromOle(color1))
         GraphicsA.DrawRectangle(Pn1, X2, Y2, XI + CellWidth - X2 - 2, YI + CellHeight - Y2 - 2)
+        Pn1.Dispose()
         Select Case N
             Case Is > 0
                 N = N Mod 10000
@@ -1274,6 +1281,7 @@ Friend Class FormModifyMT
                 J = J + CellH
             Next J6
         End If
+        PenP.Dispose()
     End Sub
     '*********************************************************************************
     '上部科目表の枠を表示する
@@ -1300,6 +1308,7 @@ Friend Class FormModifyMT
             GraphicsA.DrawLine(PenP, J, YI, J, Y2)
             J = J + KomaL * CharWidth
         Next I
+        PenP.Dispose()
     End Sub
     '*********************************************************************************
     '位置座標を書く
@@ -1327,10 +1336,13 @@ Friend Class FormModifyMT
         GraphicsA = Graphics1
         GraphicsA.DrawRectangle(Pn1, X2, Y2, X3, Y3)
 
-        ' This leaves GraphicsA pointing at the control. That is why every routine that draws into
-        ' a bitmap assigns GraphicsA again before drawing.
+        ' The control surface is released after drawing and GraphicsA returns to the grid bitmap.
+        ' Every routine that draws into a bitmap still assigns GraphicsA again before drawing.
         GraphicsA = Picture1.CreateGraphics
         GraphicsA.DrawRectangle(Pn1, X2, Y2, X3, Y3)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        Pn1.Dispose()
     End Sub
     '*********************************************************************************
     'マウスのX,Y座標を配置表のセル座標に変換する
@@ -1450,6 +1462,9 @@ Friend Class FormModifyMT
         GraphicsA.DrawRectangle(Pn1, X1, Y1, X2, Y2)
         GraphicsA = Picture2.CreateGraphics
         GraphicsA.DrawRectangle(Pn1, X1, Y1, X2, Y2)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics2
+        Pn1.Dispose()
     End Sub
     '*********************************************************************************
     'マウスのX座標を上部の表の科目座標に変換する
