@@ -79,6 +79,10 @@ Friend Class FormModifyT
 
         ' The bitmap is 22 text rows tall, room for 2 header rows plus 10 periods of 2 rows, while
         ' Picture1 itself is sized from NHour.
+        Graphics1.Dispose()
+        Graphics2.Dispose()
+        Bitmap1.Dispose()
+        Bitmap2.Dispose()
         Bitmap1 = New Bitmap((3 + KomaL * DispDays) * CharWidth + 5, 22 * CharHeight + 5)
         Bitmap2 = New Bitmap((7 + KomaL * UpKomaCols) * CharWidth + 5, 3 * CharHeight + 5)
 
@@ -1572,6 +1576,7 @@ Friend Class FormModifyT
         FillBox(X1, Y1, X2, Y2, BackColor)
         F = New Pen(ColorTranslator.FromOle(Color1))
         GraphicsA.DrawRectangle(F, X1, Y1, X2 - X1, Y2 - Y1)
+        F.Dispose()
 
 
         Select Case K
@@ -1605,9 +1610,11 @@ Friend Class FormModifyT
             GraphicsA.DrawString(SName(DAS(K)), ScreenFontH, SolidBrushA, RectangleA)
             RectangleA.Y = Y1 + ScreenFontH.Height + 1
             GraphicsA.DrawString(GetCName(K), ScreenFontH, SolidBrushA, RectangleA)
+            SolidBrushA.Dispose()
             X2 = X2 + 1
             Dim PenA As Pen = New Pen(ColorTranslator.FromOle(PicBackColor))
             GraphicsA.DrawLine(PenA, X2, Y1, X2, Y2)
+            PenA.Dispose()
         End If
 
     End Sub
@@ -1764,8 +1771,8 @@ Friend Class FormModifyT
 
 
         ' Draws into the backing bitmap so the frame survives a repaint, then straight onto the
-        ' control so it shows without a Refresh. GraphicsA is left pointing at the control
-        ' afterwards, so every drawing routine here sets GraphicsA itself before it draws. The
+        ' control so it shows without a Refresh. GraphicsA is set back to the backing bitmap
+        ' afterwards, and every drawing routine here still sets GraphicsA itself before it draws. The
         ' frame is inset 1 pixel, one pixel outside the 2-pixel inset of the cell box in
         ' DisplayKoma, so drawing it again in PicBackColor erases the cursor without touching the
         ' cell.
@@ -1774,6 +1781,9 @@ Friend Class FormModifyT
         GraphicsA.DrawRectangle(P, X, Y, D1, H1)
         GraphicsA = Picture1.CreateGraphics
         GraphicsA.DrawRectangle(P, X, Y, D1, H1)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics1
+        P.Dispose()
 
     End Sub
     Private Sub DrawPosK(ByVal R As Integer, ByVal Color1 As Integer)
@@ -1792,6 +1802,9 @@ Friend Class FormModifyT
         GraphicsA.DrawRectangle(P, X1, Y1, D, H)
         GraphicsA = Picture2.CreateGraphics
         GraphicsA.DrawRectangle(P, X1, Y1, D, H)
+        GraphicsA.Dispose()
+        GraphicsA = Graphics2
+        P.Dispose()
 
     End Sub
 
