@@ -48,7 +48,7 @@ Partial Friend Class FormNonKan
 
         N = List1.SelectedIndex + 1
         ' The "....." line added past MNonKan has no row, so its index fails this check.
-        If N <= NNonKan Then
+        If N >= 1 AndAlso N <= NNonKan Then
             TNo = NonKan(N, 0)
             no2 = NonKan(N, 1)
             no3 = NonKan(N, 2)
