@@ -373,6 +373,7 @@ Friend Class FormParaSub
                 Else
                     Combo1.Visible = False
                 End If
+                Me.CancelButton = btnCancel
                 eventArgs.SuppressKeyPress = True
         End Select
 
