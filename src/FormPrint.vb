@@ -120,7 +120,7 @@ Friend Class FormPrint
 						optChangeToday.Enabled = TodayBaseF
 						optChangeCurrent.Enabled = CurrentBaseF
 
-						Select Case PrintRangeNo
+						Select Case PrintChangeNo
 							Case 1
 								optChangeAll.Checked = True
 							Case 2
