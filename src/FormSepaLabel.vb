@@ -36,7 +36,7 @@ Friend Class FormSepaLabel
                     Sepa(I) = VBMy.FSepa(I)
                 Next I
         End Select
-        List1.SelectedIndex = 0
+        If List1.Items.Count > 0 Then List1.SelectedIndex = 0
         List1.Select()
         ChangeF = False
         VBMy.OkF = False
@@ -81,6 +81,8 @@ Friend Class FormSepaLabel
     Private Sub SetSepa()
         Dim N As Integer
         N = List1.SelectedIndex + 1
+        ' An empty list has nothing to toggle.
+        If N = 0 Then Exit Sub
         If Sepa(N) = 0 Then
             Sepa(N) = 1
         Else
