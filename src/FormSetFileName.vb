@@ -186,6 +186,7 @@ Friend Class FormSetFileName
 		Dim E As Exception
 
 		'現在の値をファイル名変数に代入
+		IP = DataGridView1.CurrentCell.RowIndex + 1
 		FileN = CStr(DataGridView1.Rows(IP - 1).Cells(0).Value)
 		With FormMain.OpenFileDialog1
 			Try
@@ -224,6 +225,7 @@ Friend Class FormSetFileName
 		Dim i As Integer
 
 		With DataGridView1
+			IP = .CurrentCell.RowIndex + 1
 			'一行ずつ繰り上げる
 			For i = 3 To IP Step -1
 				' Rows from IP down move one place lower; the value in row D is lost. When IP is 4
@@ -245,6 +247,7 @@ Friend Class FormSetFileName
 		Dim i As Integer
 
 		With DataGridView1
+			IP = .CurrentCell.RowIndex + 1
 			'一行ずつ繰り下げる
 			For i = IP To 3
 				' Rows below IP move one place up and row D is emptied. When IP is 4 the loop does
