@@ -222,6 +222,7 @@ Friend Class FormDesignKoma
 
     Private Sub btnOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnOK.Click
 
+        If Combo1.Focused Then Call Combo1_Leave(Combo1, System.EventArgs.Empty)
         LenK = IVal(Combo1.Text)
         ' Each cell takes one column more than its width, the same as KomaL1 in DisplayKoma.
         KomaL = LenK + 1

@@ -220,6 +220,8 @@ Friend Class FormPara
         Dim CIdx, FIdx, i, TIdx As Integer
         Dim ChangeF As Boolean
 
+        If txtParaAuto.Focused Then Call txtParaAuto_Leave(txtParaAuto, System.EventArgs.Empty)
+        If cmbKX.Focused Then Call cmbKX_Leave(cmbKX, System.EventArgs.Empty)
         ParaModifyAuto = txtParaAuto.Text
 
         GetPara()

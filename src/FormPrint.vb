@@ -431,6 +431,7 @@ Friend Class FormPrint
 	End Sub
 	Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
 
+		If Array.IndexOf({txtMarginTop, txtMarginBottom, txtMarginLeft, txtMarginRight}, ActiveControl) >= 0 Then Call txtMargin_Leave(ActiveControl, System.EventArgs.Empty)
 		GetOption()
 
 		If OkF <> True Then

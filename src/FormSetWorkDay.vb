@@ -64,6 +64,9 @@ Partial Public Class FormSetWorkDay
 	Private Sub btnOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnOK.Click
 		Dim s As String
 		
+		If txtEditDays.Focused Then Call txtEditDays_Leave(txtEditDays, System.EventArgs.Empty)
+		If txtDispDays.Focused Then Call txtDispDays_Leave(txtDispDays, System.EventArgs.Empty)
+		
 		If EditDays1 <> EditDaysA Or DispDays1 <> DispDaysA Then
 			
 			EditDaysA = EditDays1
