@@ -91,12 +91,19 @@ Friend Class FormStartNendo
         Call TTE.GetData(2)
 
         If ChangedPlanF Then Call SavePlan()
+        ' SavePlan has shown the error of a plan it could not save.
+        If ChangedPlanF Then Exit Sub
 
-        ' DeleteFile ignores errors, so a missing or locked file is skipped without notice.
-        Call DeleteFile("BaseData.dat")
-        Call DeleteFile("Nikka.dat")
-        Call DeleteFile("Jisuu10.dat")
-        Call DeleteFile("Kansuu10.dat")
+        ' DeleteFile skips a missing file; a file that cannot be deleted stops the new-year processing.
+        Try
+            Call DeleteFile("BaseData.dat")
+            Call DeleteFile("Nikka.dat")
+            Call DeleteFile("Jisuu10.dat")
+            Call DeleteFile("Kansuu10.dat")
+        Catch ex As Exception
+            Call MsgOkE("データファイルを消去できませんでした。" & vbCrLf & ex.Message)
+            Exit Sub
+        End Try
 
         If System.IO.File.Exists(PastFile) Then
             Dim ret As Integer
@@ -131,13 +138,9 @@ Friend Class FormStartNendo
     Private Sub DeleteFile(ByVal F As String)
 
         F = IO.Path.Combine(ComPath, F)
-        Try
-            If System.IO.File.Exists(F) Then
-                My.Computer.FileSystem.DeleteFile(F)
-            End If
-        Catch ex As Exception
-
-        End Try
+        If System.IO.File.Exists(F) Then
+            My.Computer.FileSystem.DeleteFile(F)
+        End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
