@@ -126,6 +126,8 @@ Module TCommon
 
         'タイトル文字の高さを取得する
         TextSize = PrinterObject.Graphics.MeasureString("A", MMTitleFont)
+        MMTitleFont.Dispose()
+        MMPrintFont.Dispose()
         TitleHeight = TextSize.Height + TextH * 0.25
 
         PrintCharH = TextH * 1.25 'Vertical D用紙P用紙
