@@ -352,19 +352,21 @@ Module TTD
                                 Else
                                     ' A new room/category pair is numbered by how many categories
                                     ' its room already uses. These limits only record errors, and
-                                    ' the pair is still added.
+                                    ' the pair is added only while the overall limit allows it.
                                     If LastNFH >= 50 Then
                                         SetError(1, WI, 7, "特別教室全体で使用している分類名の数が多過ぎます。")
                                     End If
                                     If WFH(WFno) >= 9 Then
                                         SetError(1, WI, 7, DataA(WI, 6) + "で使用している分類名の数が多過ぎます。")
                                     End If
-                                    LastNFH = LastNFH + 1
-                                    HFNo(LastNFH) = WFno
-                                    HHNo(LastNFH) = WHno
-                                    WFH(WFno) = WFH(WFno) + 1
-                                    WHC = WFH(WFno)
-                                    WFHC(LastNFH) = WHC
+                                    If LastNFH < 50 Then
+                                        LastNFH = LastNFH + 1
+                                        HFNo(LastNFH) = WFno
+                                        HHNo(LastNFH) = WHno
+                                        WFH(WFno) = WFH(WFno) + 1
+                                        WHC = WFH(WFno)
+                                        WFHC(LastNFH) = WHC
+                                    End If
                                 End If
                             End If
                         End If
