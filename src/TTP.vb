@@ -65,6 +65,7 @@ Module TTP
         ' cells rather than through them.
         GXH = CSng(MarginLeft + PrintCharW * 0.48)
         GYH = CSng(MarginHead + PrintCharH * 0.84)
+        If FontB IsNot Nothing Then FontB.Dispose()
         FontB = New Font(PrinterFontName, PrinterFontSize, FontStyle.Bold)
 
         '　KomaL->KomaW,KomaH,ItemNを設定、LenK->LenW
@@ -1543,6 +1544,7 @@ Module TTP
         F1 = New Font(PrinterFontName, PrinterFontSize)
         F0 = Brushes.Black
         PrinterObject.Graphics.DrawString(A, F1, F0, MarginLeft + X * PrintCharW, MarginHead + Y * PrintCharH)
+        F1.Dispose()
     End Sub
 
     Private Sub SetPlanJisuuWeek()
