@@ -118,6 +118,8 @@ Module VBBan
         ' times the font height.
         TitleHeight = CSng(S2.Height + DCharHA * 0.25)
         PrintCharH = DCharHA * 1.25
+        TitleFont.Dispose()
+        PrintFont.Dispose()
 
         PrintColN = CInt(Int(Width0 / PrintCharW))
 
@@ -287,6 +289,7 @@ Module VBBan
     Sub PrintHeader()
 
         If HTitleF = True Then
+            If FontA IsNot Nothing Then FontA.Dispose()
             FontA = New Font(TitleFontName, TitleFontSize)
             PrintG(MarginLeft + 2 * PrintCharW, MarginTop, HTitle)
         End If
@@ -309,6 +312,7 @@ Module VBBan
         ' When the title is taller than one line, the header text sits on the title's last line.
         If TitleHeight > PrintCharH Then Dfy = Dfy + TitleHeight - PrintCharH
 
+        If FontA IsNot Nothing Then FontA.Dispose()
         FontA = New Font(PrinterFontName, PrinterFontSize)
         PrintG(Dfx, Dfy, AAA)
 
