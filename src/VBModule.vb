@@ -875,8 +875,9 @@ Module VBMy
     ''' </summary>
     Sub PrintD(ByVal X As Integer, ByVal Y As Integer, ByVal Color1 As Integer, ByVal A As String)
 
-        Dim BrushA As New SolidBrush(ColorTranslator.FromOle(Color1))
-        GraphicsA.DrawString(A, ScreenFont, BrushA, CharLeft + X * CharWidth, CharTop + Y * CharHeight)
+        Using BrushA As New SolidBrush(ColorTranslator.FromOle(Color1))
+            GraphicsA.DrawString(A, ScreenFont, BrushA, CharLeft + X * CharWidth, CharTop + Y * CharHeight)
+        End Using
     End Sub
 
     ''' <summary>
@@ -885,8 +886,9 @@ Module VBMy
     ''' </summary>
     Sub FillBox(ByVal GX1 As Integer, ByVal GY1 As Integer, ByVal GX2 As Integer, ByVal GY2 As Integer, ByVal Color1 As Integer)
 
-        Dim BrushA As New SolidBrush(ColorTranslator.FromOle(Color1))
-        GraphicsA.FillRectangle(BrushA, GX1, GY1, GX2 - GX1 + 1, GY2 - GY1 + 1)
+        Using BrushA As New SolidBrush(ColorTranslator.FromOle(Color1))
+            GraphicsA.FillRectangle(BrushA, GX1, GY1, GX2 - GX1 + 1, GY2 - GY1 + 1)
+        End Using
     End Sub
 
     Sub SetMainCaption()
