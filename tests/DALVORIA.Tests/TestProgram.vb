@@ -41,8 +41,11 @@ Public Class ProgramFixture
                NFile = 2
                WeekFileName(1) = Path.Combine(Work, "A.ttm")
                WeekFileName(2) = Path.Combine(Work, "B.ttm")
+               ' Day 15 is today. The days from today to the coming Tuesday have no week, so the edit
+               ' days start on a Tuesday whatever today's weekday.
+               Dim NoWeek As Integer = (DayOfWeek.Tuesday - Today.DayOfWeek + 7) Mod 7
                For K As Integer = 1 To NDays
-                   PlanD(1, K) = If(((K - 1) \ 7) Mod 2 = 0, "A", "B")
+                   PlanD(1, K) = If(K >= 15 AndAlso K < 15 + NoWeek, "", If(((K - 1) \ 7) Mod 2 = 0, "A", "B"))
                Next
                SavePlan()
                Main = Forms(Of FormMain)()
