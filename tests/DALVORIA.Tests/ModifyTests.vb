@@ -410,12 +410,20 @@ Public Class ModifyTests
                               ProgramFixture.CallPrivate(ProgramFixture.Main, "MenuView_DropDownOpening", Nothing, EventArgs.Empty)
                               ProgramFixture.Main.mnuTableF.PerformClick()
                               Dim F = ProgramFixture.Forms(Of FormModifyF)()
-                              Dim Old = FKyoyou(PosF)
-                              F.Text1.Text = "2"
-                              Assert.Equal(2, FKyoyou(PosF))
-                              Assert.True(ChangedBaseDataF)
-                              F.Text1.Text = CStr(Old)
-                              ChangedBaseDataF = False
+                              Dim Old = {FKyoyou(1), FKyoyou(2)}
+                              ' With the first two rooms in the other order, showing a room changes no room's limit.
+                              FKyoyou(1) = 3 : FKyoyou(2) = 1 : Swap(FNo(1), FNo(2))
+                              Try
+                                  F.Combo1.SelectedIndex = 1 : F.Combo1.SelectedIndex = 0
+                                  Assert.Equal({3, 1}, {FKyoyou(1), FKyoyou(2)})
+                                  Assert.False(ChangedBaseDataF)
+                                  F.Text1.Text = "2"
+                                  Assert.Equal(2, FKyoyou(FNo(PosF)))
+                                  Assert.True(ChangedBaseDataF)
+                              Finally
+                                  Swap(FNo(1), FNo(2)) : FKyoyou(1) = Old(0) : FKyoyou(2) = Old(1)
+                                  ChangedBaseDataF = False
+                              End Try
                           End Sub)
     End Sub
 

@@ -243,6 +243,19 @@ Public Class NikkaTests
                                   Assert.Equal(3, NFile)
                                   Assert.Equal({OldFiles(2), OldFiles(1), OldFiles(2), ""}, WeekFileName.Skip(1).ToArray)
                                   Assert.True(ChangedPlanF And StartNendoF And ChangedStartDayF)
+                                  ' 削除 acts on the row the arrow key went to, with a user's keys and clicks, which the
+                                  ' dialog's own loop takes: row D clicked, Up, 削除 empties row C, OK.
+                                  Handlers.Enqueue(Sub(f)
+                                                       With CType(f, FormSetFileName)
+                                                           Dim R As Rectangle = .DataGridView1.GetCellDisplayRectangle(0, 3, True)
+                                                           Dim D As Point = .DataGridView1.PointToScreen(New Point(R.X + 5, R.Y + 5))
+                                                           Dim Del As Point = .btnDelete.PointToScreen(New Point(5, 5)), Ok As Point = .btnOK.PointToScreen(New Point(5, 5))
+                                                           Process.Start("xdotool", $"mousemove {D.X} {D.Y} click 1 sleep 0.5 key Up sleep 0.5 mousemove {Del.X} {Del.Y} click 1 sleep 0.5 mousemove {Ok.X} {Ok.Y} click 1")
+                                                       End With
+                                                   End Sub)
+                                  Click(Main.mnuSetFileName)
+                                  Assert.Equal(2, NFile)
+                                  Assert.Equal({OldFiles(2), OldFiles(1), "", ""}, WeekFileName.Skip(1).ToArray)
                               End Sub)
         Finally
             ProgramFixture.UI(Sub()

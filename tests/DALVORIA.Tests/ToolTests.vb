@@ -436,6 +436,36 @@ Public Class ToolTests
                          Assert.Equal(8, N)
                          Assert.DoesNotContain("未使用", TName.Take(NT + 1))
                      End Sub)
+        ' Two unused teachers first in the list order leave the others in theirs.
+        KeepBaseData(Sub()
+                         AppendName(1, "未使用") : AppendName(1, "未使用2")
+                         Dim Order As Integer() = Nothing
+                         Handle(Of FormCleanUp)(Sub(C)
+                                                    For K As Integer = 1 To 8 : TNo(K + 2) = K : Next
+                                                    TNo(1) = 9 : TNo(2) = 10
+                                                    ProgramFixture.CallPrivate(C, "CleanT")
+                                                    Order = TNo.Skip(1).Take(NT).ToArray
+                                                    C.btnCancel.PerformClick()
+                                                End Sub)
+                         Main.mnuCleanUp.PerformClick() : Check()
+                         Assert.Equal(Enumerable.Range(1, 8), Order)
+                     End Sub)
+        ' A supervised absence keeps the absent teacher's lesson and the link to the supervisor.
+        KeepBaseData(Sub()
+                         ModifyTests.ShowT()
+                         Dim T As Integer = TNo(PosT), Lesson As Integer, Link As Integer
+                         ModifyTests.Press(ModifyTests.FT, 1, 5)
+                         ModifyTests.Edit(Main.mnuFuzai)
+                         Handlers.Enqueue(Sub(f) CType(f, FormAssignK).mnuKanTry.PerformClick())
+                         ModifyTests.Edit(Main.mnuKantoku)
+                         Lesson = TTable(T, 1, 5) : Link = TKTable(T, 1, 5)
+                         Handle(Of FormCleanUp)(Sub(C)
+                                                    ProgramFixture.CallPrivate(C, "CleanT")
+                                                    C.btnCancel.PerformClick()
+                                                End Sub)
+                         Main.mnuCleanUp.PerformClick() : Check()
+                         Assert.Equal({Lesson, Link}, {TTable(T, 1, 5), TKTable(T, 1, 5)})
+                     End Sub)
     End Sub
 
     <Fact>
