@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>J2–J10: the File (保存, 読み込み, 初期化, 終了) and Edit (手順, data-grid edits, 移動方向) menus.</summary>
+''' <summary>The File (保存, 読み込み, 初期化, 終了) and Edit (手順, data-grid edits, 移動方向) menus.</summary>
 <Collection("Program")>
 Public Class FileEditTests
     Private Shared ReadOnly Property Main As FormMain
@@ -50,7 +50,7 @@ Public Class FileEditTests
         Return Path.Combine(ComPath, Name)
     End Function
 
-    ' ---- J2 / J3 -------------------------------------------------------------------------
+    ' ---- 時間割の保存 / 時間割の読み込み ----------------------------------------------------
 
     <Fact>
     Sub NormalSaveThenLoadGivesBackTheDayTables()
@@ -158,7 +158,7 @@ Public Class FileEditTests
                           End Sub)
     End Sub
 
-    ' ---- J4 ------------------------------------------------------------------------------
+    ' ---- 時間割の初期化 --------------------------------------------------------------------
 
     <Fact>
     Sub ReLoadRebuildsTheChosenDaysOrAllDays()
@@ -207,7 +207,7 @@ Public Class FileEditTests
         ProgramFixture.Reset()
     End Sub
 
-    ' ---- J5 ------------------------------------------------------------------------------
+    ' ---- 終了 ------------------------------------------------------------------------------
 
     <Fact>
     Sub ClosingAsksToSaveTheChangesAndWritesTheDataFiles()
@@ -263,7 +263,7 @@ Public Class FileEditTests
                           End Sub)
     End Sub
 
-    ' ---- J6 – J8 ------------------------------------------------------------------------
+    ' ---- 元に戻す, 繰り返す, しおり, 手順消去 ------------------------------------------------
 
     <Fact>
     Sub UndoAfterAMoveRestoresTheCellAndRedoMovesItAgain()
@@ -330,7 +330,7 @@ Public Class FileEditTests
                           End Sub)
     End Sub
 
-    ' ---- J9 / J10 ------------------------------------------------------------------------
+    ' ---- Data-grid edits, 移動方向 ---------------------------------------------------------
 
     ''' <summary>Opens コマデータの追加 (FormData 1) from the 日課 menu.</summary>
     Private Shared Function OpenKomaData() As DataGridView

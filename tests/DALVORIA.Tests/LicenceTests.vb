@@ -1,6 +1,6 @@
 Imports System.Net
 
-''' <summary>J80–J84: version, update check and registration, with the licence check in force.</summary>
+''' <summary>Version, update check and registration, with the licence check in force.</summary>
 <Collection("Program")>
 Public Class LicenceTests
     <Fact>

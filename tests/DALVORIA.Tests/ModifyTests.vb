@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>J11–J18 (views) and J32–J52 (modify operations) on the sample school, through FormMain's menus and the views' mouse handlers.</summary>
+''' <summary>The views and the modify operations on the sample school, through FormMain's menus and the views' mouse handlers.</summary>
 <Collection("Program")>
 Public Class ModifyTests
     Friend Shared ReadOnly Property FT As FormModifyT
@@ -65,7 +65,7 @@ Public Class ModifyTests
                               Next
                               Assert.True(ProgramFixture.Forms(Of FormUpKoma)().LoadF)
                               Assert.Equal(1, ProgramFixture.Forms(Of FormUpKoma)().DataGridView1.RowCount)
-                              ' J17: the lesson data of the lesson under the cursor.
+                              ' The lesson data of the lesson under the cursor.
                               ShowT()
                               Press(FT, 1, 3)
                               ProgramFixture.CallPrivate(M, "MenuView_DropDownOpening", Nothing, EventArgs.Empty)
@@ -108,7 +108,7 @@ Public Class ModifyTests
                               ProgramFixture.CallPrivate(FT, "Picture1_MouseUp", FT.Picture1, New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0))
                               Assert.Equal(K, Cell(1, 2))
                               Assert.Equal(0, Cell(1, 5))
-                              ' J34 by drag: released over the unplaced strip.
+                              ' By drag: released over the unplaced strip.
                               Dim N = NUpKoma
                               Press(FT, 1, 2, Up:=False)
                               ProgramFixture.CallPrivate(FT, "Picture1_MouseUp", FT.Picture1, New MouseEventArgs(MouseButtons.Left, 1, X, FT.Picture2.Top - FT.Picture1.Top + 5, 0))
@@ -148,7 +148,7 @@ Public Class ModifyTests
                               Assert.Equal(0, Cell(1, 5))
                               Assert.Equal(N + 1, NUpKoma)
                               Assert.Equal(GetI(K), UpKoma(NUpKoma))
-                              ' J41 代入: the unplaced lesson is put on hour 1.
+                              ' 代入: the unplaced lesson is put on hour 1.
                               PressUp(1)
                               Edit(ProgramFixture.Main.mnuPushDown, 2)
                               Press(FT, 1, 1)
@@ -309,7 +309,7 @@ Public Class ModifyTests
                               Dim M = ProgramFixture.Main
                               Assert.True(M.ContextMenuStripM.Visible)
                               M.ContextMenuStripM.Close()
-                              ' J47: the lesson's class, 2-1.
+                              ' The lesson's class, 2-1.
                               CType(M.pumTableC.DropDownItems(0), ToolStripMenuItem).PerformClick()
                               Assert.Equal("2-1", ProgramFixture.Forms(Of FormModifyC)().Combo1.Text)
                           End Sub)
@@ -458,7 +458,7 @@ Public Class ModifyTests
                               Dim K = Cell(1, 5), N = NUpKoma
                               Press(FT, 1, 5)
                               Edit(ProgramFixture.Main.mnuPopUp)
-                              ' J41 手代入 onto hour 1.
+                              ' 手代入 onto hour 1.
                               PressUp(1)
                               Edit(ProgramFixture.Main.mnuPushManual, 2)
                               Press(FT, 1, 1)
@@ -470,7 +470,7 @@ Public Class ModifyTests
                               Dim K = Cell(1, 1)
                               Press(FT, 1, 1)
                               Edit(ProgramFixture.Main.mnuPopUp)
-                              ' J42 代入候補: searched from hour 1, then the found hour is confirmed.
+                              ' 代入候補: searched from hour 1, then the found hour is confirmed.
                               PressUp(1)
                               Edit(ProgramFixture.Main.mnuPushSearch, 2)
                               Press(FT, 1, 1)

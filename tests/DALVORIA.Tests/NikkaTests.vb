@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>J19–J31: the 日課 menu and the allocation conditions.</summary>
+''' <summary>The 日課 menu and the allocation conditions.</summary>
 <Collection("Program")>
 Public Class NikkaTests
     Private Shared ReadOnly Main As FormMain = ProgramFixture.Main

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J53–J60: ファイル → 印刷. Each item opens FormPrint, which closes itself when no printer is
+''' ファイル → 印刷. Each item opens FormPrint, which closes itself when no printer is
 ''' installed; the tests then run the print code its clipboard button runs (TTP.PrintClip) with the
 ''' choices FormPrint leaves, so no printer is needed.
 ''' </summary>

@@ -1,4 +1,4 @@
-''' <summary>J1: the program's start on the sample school.</summary>
+''' <summary>The program's start on the sample school.</summary>
 <Collection("Program")>
 Public Class StartTests
     <Fact>

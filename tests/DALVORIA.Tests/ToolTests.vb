@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>J61–J77 (ツール and ラベル名): settings, name editing and the files they keep.</summary>
+''' <summary>ツール and ラベル名: settings, name editing and the files they keep.</summary>
 <Collection("Program")>
 Public Class ToolTests
     Private Shared ReadOnly Main As FormMain = ProgramFixture.Main
@@ -29,7 +29,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J61ScreenFontIsAppliedAndSaveIniLoadIniBringSettingsBack()
+    Sub ScreenFontIsAppliedAndSaveIniLoadIniBringSettingsBack()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim Name0 As String = ScreenFontName, Size0 As Single = ScreenFontSize
@@ -59,7 +59,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J62LabelLengthsOutsideTheRangeAreRefusedAndNewOnesApplied()
+    Sub LabelLengthsOutsideTheRangeAreRefusedAndNewOnesApplied()
         ProgramFixture.Reset()
         Dim Plan As FormData = Nothing, Names As FormLabel = Nothing
         ProgramFixture.UI(Sub()
@@ -93,7 +93,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J63KomaWidthAndPresetColoursAreApplied()
+    Sub KomaWidthAndPresetColoursAreApplied()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim K0 As Integer = LenK, B0 As Integer = FreeBackColor
@@ -111,7 +111,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J64AndJ75DateAxisAndToolbarToggle()
+    Sub DateAxisAndToolbarToggle()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim D0 As Boolean = DHYokoF
@@ -129,7 +129,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J65WorkFolderTakesEffectNextStartAndWorkPathDatOnlyForASite()
+    Sub WorkFolderTakesEffectNextStartAndWorkPathDatOnlyForASite()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim Srv As String = Path.Combine(SysPath, "WorkPath.dat")
@@ -156,7 +156,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J66WorkDaysAreClampedTo5To30AndKeptInTTNA()
+    Sub WorkDaysAreClampedTo5To30AndKeptInTTNA()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim E0 As Integer = EditDaysA, D0 As Integer = DispDaysA
@@ -182,7 +182,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J67PastTableSettingIsKeptInTTNA()
+    Sub PastTableSettingIsKeptInTTNA()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim P0 As Boolean = PastF, F0 As String = PastFile
@@ -201,7 +201,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J68J69PasswordIsKeptInTTNBAndItsSkipInTheRegistry()
+    Sub PasswordIsKeptInTTNBAndItsSkipInTheRegistry()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Handle(Of FormSetPassword)(Sub(P)
@@ -230,7 +230,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J70NewYearNeedsTheTickAndItsHiddenKeysSetOptionsAndCopyTheData()
+    Sub NewYearNeedsTheTickAndItsHiddenKeysSetOptionsAndCopyTheData()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim Desk As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "TTNdata" & Mid(NowDay, 1, 4) & "-" & Mid(NowDay, 6, 2) & "-" & Mid(NowDay, 9, 2))
@@ -257,7 +257,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J72ANewPeriodNameListRenamesThePeriods()
+    Sub ANewPeriodNameListRenamesThePeriods()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim H0 As String = HourNameX
@@ -280,7 +280,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J73BaseDataCountsShowUseAndMaximum()
+    Sub BaseDataCountsShowUseAndMaximum()
         ProgramFixture.Reset()
         ProgramFixture.UI(Sub()
                               Dim Cells As New List(Of Object)
@@ -325,7 +325,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J76AnAddedTeacherIsInTheListsAndInBaseData()
+    Sub AnAddedTeacherIsInTheListsAndInBaseData()
         ProgramFixture.Reset()
         KeepBaseData(Sub()
                          AppendName(1, "新任")
@@ -347,7 +347,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J76ADuplicateOrEmptyNameIsRefused()
+    Sub ADuplicateOrEmptyNameIsRefused()
         ProgramFixture.Reset()
         KeepBaseData(Sub()
                          AppendName(1, TName(1))
@@ -384,7 +384,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J77ARenameIsRecordedADuplicateRefusedAndCancelPutsTheNameBack()
+    Sub ARenameIsRecordedADuplicateRefusedAndCancelPutsTheNameBack()
         ProgramFixture.Reset()
         KeepBaseData(Sub()
                          Dim Old As String = TName(TNo(1)), Other As String = TName(TNo(2))
@@ -414,7 +414,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Sub J74CleanUpRemovesAnUnusedTeacherAndReportsWhenThereIsNone()
+    Sub CleanUpRemovesAnUnusedTeacherAndReportsWhenThereIsNone()
         ProgramFixture.Reset()
         KeepBaseData(Sub()
                          Handle(Of FormCleanUp)(Sub(C)
