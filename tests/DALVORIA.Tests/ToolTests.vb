@@ -413,6 +413,15 @@ Public Class ToolTests
                      End Sub)
     End Sub
 
+    ''' <summary>Runs the teachers' clean-up in 基本データの整理 as its OK does (OK itself would restart the program), then cancels.</summary>
+    Private Shared Sub CleanTeachers()
+        Handle(Of FormCleanUp)(Sub(C)
+                                   ProgramFixture.CallPrivate(C, "CleanT")
+                                   C.btnCancel.PerformClick()
+                               End Sub)
+        Main.mnuCleanUp.PerformClick() : Check()
+    End Sub
+
     <Fact>
     Sub CleanUpRemovesAnUnusedTeacherAndReportsWhenThereIsNone()
         ProgramFixture.Reset()
@@ -425,30 +434,17 @@ Public Class ToolTests
                          Main.mnuCleanUp.PerformClick() : Check()
                          Assert.Equal("削除するデータはありませんでした。", LastMessage)
                          AppendName(1, "未使用")
-                         Dim N As Integer
-                         ' OK would restart the program, so the teachers' clean-up is run as OK runs it.
-                         Handle(Of FormCleanUp)(Sub(C)
-                                                    ProgramFixture.CallPrivate(C, "CleanT")
-                                                    N = NT
-                                                    C.btnCancel.PerformClick()
-                                                End Sub)
-                         Main.mnuCleanUp.PerformClick() : Check()
-                         Assert.Equal(8, N)
+                         CleanTeachers()
+                         Assert.Equal(8, NT)
                          Assert.DoesNotContain("未使用", TName.Take(NT + 1))
                      End Sub)
         ' Two unused teachers first in the list order leave the others in theirs.
         KeepBaseData(Sub()
                          AppendName(1, "未使用") : AppendName(1, "未使用2")
-                         Dim Order As Integer() = Nothing
-                         Handle(Of FormCleanUp)(Sub(C)
-                                                    For K As Integer = 1 To 8 : TNo(K + 2) = K : Next
-                                                    TNo(1) = 9 : TNo(2) = 10
-                                                    ProgramFixture.CallPrivate(C, "CleanT")
-                                                    Order = TNo.Skip(1).Take(NT).ToArray
-                                                    C.btnCancel.PerformClick()
-                                                End Sub)
-                         Main.mnuCleanUp.PerformClick() : Check()
-                         Assert.Equal(Enumerable.Range(1, 8), Order)
+                         For K As Integer = 1 To 8 : TNo(K + 2) = K : Next
+                         TNo(1) = 9 : TNo(2) = 10
+                         CleanTeachers()
+                         Assert.Equal(Enumerable.Range(1, 8), TNo.Skip(1).Take(NT))
                      End Sub)
         ' A supervised absence keeps the absent teacher's lesson and the link to the supervisor.
         KeepBaseData(Sub()
@@ -459,11 +455,7 @@ Public Class ToolTests
                          Handlers.Enqueue(Sub(f) CType(f, FormAssignK).mnuKanTry.PerformClick())
                          ModifyTests.Edit(Main.mnuKantoku)
                          Lesson = TTable(T, 1, 5) : Link = TKTable(T, 1, 5)
-                         Handle(Of FormCleanUp)(Sub(C)
-                                                    ProgramFixture.CallPrivate(C, "CleanT")
-                                                    C.btnCancel.PerformClick()
-                                                End Sub)
-                         Main.mnuCleanUp.PerformClick() : Check()
+                         CleanTeachers()
                          Assert.Equal({Lesson, Link}, {TTable(T, 1, 5), TKTable(T, 1, 5)})
                      End Sub)
     End Sub
