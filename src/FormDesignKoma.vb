@@ -358,35 +358,6 @@ Friend Class FormDesignKoma
                 KomaColor(PosF) = 16711680
 
 
-                KomaColor(FreeF) = RGB(255, 255, 255)
-                KomaColor(FreeT) = RGB(0, 255, 0)
-                KomaColor(FreeB) = RGB(0, 128, 128)
-
-                KomaColor(FixF) = RGB(0, 0, 0)
-                KomaColor(FixT) = RGB(0, 255, 0)
-                KomaColor(FixB) = RGB(159, 159, 159)
-
-                KomaColor(FlexF) = RGB(255, 255, 255)
-                KomaColor(FlexT) = RGB(0, 255, 0)
-                KomaColor(FlexB) = RGB(0, 50, 50)
-
-                KomaColor(MarkF) = RGB(255, 255, 255)
-                KomaColor(MarkT) = RGB(0, 255, 0)
-                KomaColor(MarkB) = RGB(255, 128, 64)
-
-                KomaColor(MovedF) = RGB(255, 255, 255)
-                KomaColor(MovedT) = RGB(0, 255, 0)
-                KomaColor(MovedB) = RGB(255, 64, 64)
-
-                KomaColor(PicF) = RGB(0, 0, 0)
-                KomaColor(PicB) = RGB(255, 255, 255)
-
-                KomaColor(TitleF) = RGB(0, 0, 0)
-                KomaColor(LineF) = RGB(192, 192, 192)
-
-                KomaColor(PosF) = RGB(0, 0, 255)
-
-
                 NormalColor = 1
                 btnVal.Text = "標準設定 １"
         End Select

@@ -106,6 +106,13 @@ Public Class ToolTests
                               Assert.Equal(9, LenK)
                               Assert.Equal(10, KomaL)
                               Assert.Equal(RGB(0, 128, 128), FreeBackColor)
+                              ' The third press applies preset 3.
+                              Handle(Of FormDesignKoma)(Sub(D)
+                                                   For I As Integer = 1 To 3 : D.btnVal.PerformClick() : Next
+                                                   D.btnOK.PerformClick()
+                                               End Sub)
+                              Main.mnuSetKoma.PerformClick() : Check()
+                              Assert.Equal(10944422, FreeBackColor)
                               LenK = K0 : KomaL = K0 + 1 : FreeBackColor = B0 : RefreshFormM()
                           End Sub)
     End Sub
